@@ -44,7 +44,7 @@ Partial Public Class Main
         For Each folder As String In tmpArray
             ' The layout name is the last path segment. The vorlagen folder needs at least one
             ' subfolder, or setting SelectedIndex below throws.
-            separate = folder.Split("\")
+            separate = folder.Split(Path.DirectorySeparatorChar)
             CB_VorlageLayout.Items.Add(separate(separate.Length - 1))
 
             If separate(separate.Length - 1) = "default" Then DefaultIndex = CB_VorlageLayout.Items.Count - 1

@@ -47,7 +47,7 @@ Partial Public Class Main
             ' the same way, or stored passwords no longer decrypt.
             Array.Copy(temp, 0, hash, 15, 16)
             AES.Key = hash
-            AES.Mode = Security.Cryptography.CipherMode.ECB
+            AES.Mode = System.Security.Cryptography.CipherMode.ECB
             Dim DESEncrypter As System.Security.Cryptography.ICryptoTransform = AES.CreateEncryptor
             ' ASCII encoding turns each non-ASCII character into '?', so such characters do not
             ' survive a round trip through these two functions.
@@ -74,7 +74,7 @@ Partial Public Class Main
             Array.Copy(temp, 0, hash, 0, 16)
             Array.Copy(temp, 0, hash, 15, 16)
             AES.Key = hash
-            AES.Mode = Security.Cryptography.CipherMode.ECB
+            AES.Mode = System.Security.Cryptography.CipherMode.ECB
             Dim DESDecrypter As System.Security.Cryptography.ICryptoTransform = AES.CreateDecryptor
             Dim Buffer As Byte() = Convert.FromBase64String(input)
             decrypted = System.Text.ASCIIEncoding.ASCII.GetString(DESDecrypter.TransformFinalBlock(Buffer, 0, Buffer.Length))

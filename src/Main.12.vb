@@ -61,6 +61,12 @@ Partial Public Class Main
         Dim KORounds As Int16
     End Structure
 
+    '### KO-Phase, an GnC_KO als Trostrunde übergeben (1 = Trostrunde)
+    Enum KOCreateMode As Short
+        normal = 0
+        Trost = 1
+    End Enum
+
     '### Table
     Structure Table
         Dim Id As Int16
