@@ -16,6 +16,7 @@ Public Class StartTests
             Assert.That(App.Window.Visible, [Is].True)
             Assert.That(App.Window.TB_Log.Text, Does.Contain("MYSQL .NET Connector verwendet"))
             Assert.That(App.Window.TC_Main.TabPages.Count, [Is].EqualTo(6))
+            Assert.That(App.Window.BT_Generate.Enabled, [Is].True, "silent DB test at the start")
         End Using
         Settings.Reload()
         Assert.That(Settings.Lizenzfenster, [Is].True)
