@@ -7,6 +7,7 @@ Public Class GenerateTests
     Public Sub SetUp()
         App.Reset()
         Tournament.Load()
+        If Directory.Exists(App.UploadFolder) Then Directory.Delete(App.UploadFolder, True)
     End Sub
 
     Private Shared Function Page(name As String) As String
@@ -34,6 +35,7 @@ Public Class GenerateTests
             AssertNoPlaceholderLeft(name)
         Next
         Assert.That(Page("index.html"), Does.Contain("Demo Open 2026"))
+        Assert.That(Page("index.html"), Does.Contain("<SPAN class='alderix_nav_group'>Einzel</SPAN>" & vbNewLine & "<ul class=""nav_bar_classes"">" & vbNewLine & "<li><a href='./type_1.html' class='alderix_nav_link'>Herren </a></li>"))
         Assert.That(Page("ko_type_1_0_0.html"), Does.Contain("<span class='alderix_kowinner'>Adler, Anton</span>"))
         Assert.That(Page("winners.html"), Does.Contain("Engel, Emil"))
         Assert.That(Page("turnierinfo.xml"), Does.Contain("<ort>Musterstadt</ort>"))
@@ -169,5 +171,79 @@ Public Class GenerateTests
         Assert.That(Page("ko_type_35_0_1.html"), Does.Contain("<td rowspan='4'>" & Winner("Adler, Anton") & "</td>"))
         Assert.That(Page("type_35.html"), Does.Contain("ko_type_35_0_1.html'>KO-TROST"))
         Assert.That(Page("winners.html"), Does.Contain("Klasse 35 (Trostrunde)"))
+    End Sub
+
+    <Test>
+    Public Sub SwissAndTeamClassesGetTheirGroupAndMatchPages()
+        Tournament.AddType(36, 1, 0, system:=4)
+        Tournament.Execute("INSERT INTO Playgroups (Grou_ID, Grou_Type_ID, Grou_Name) VALUES (9, 36, 'S')", Nothing)
+        For position = 1 To 4
+            Tournament.Execute("INSERT INTO playerpergroup (PPGr_Grou_ID, PPGr_Play_ID, PPGr_Position, PPGr_Games, PPGr_Buchholz, PPGr_FeinBuchholz) VALUES (9, @p0, @p0, '1 : 0', @p1, @p2)", {position, 10 - position, 30 - position})
+        Next
+        Tournament.AddMatch(36, 9, 1, 1, 2)
+        Tournament.Execute("UPDATE type SET Type_KOSize = 2 WHERE Type_Id = 3", Nothing)
+        Dim final = Tournament.AddMatch(3, 999, 1001, 1000001, 1000002)
+        Tournament.AddMatch(3, 999, 1, 9, 11, parent:=final, teamSystemMatch:=1)
+        Generate().Dispose()
+        AssertNoPlaceholderLeft("type_36.html")
+        Assert.That(Page("type_36.html"), Does.Contain("Klasse 36 - Schweizer System"))
+        Assert.That(Page("type_36.html"), Does.Contain("<TH class='alderix_gh_saetze'>BHZ</TH><TH class='alderix_gh_baelle'>fBHZ</TH></TR>"))
+        Assert.That(Page("type_36.html"), Does.Contain("<TD>1 : 0</TD><TD>9</TD><TD>29</TD></TR>"))
+        Assert.That(Page("group_9.html"), Does.Contain("<TD>Adler, Anton</TD><TD>Brandt, Bernd</TD><TD>11:7 | 9:11 | 11:5 | 11:8</TD><TD>3:1</TD>"))
+        ' The team group page lists each team match with its single matches.
+        Assert.That(Page("group_3.html"), Does.Contain("TTC Musterstadt I gegen TSV Beispielhausen I"))
+        Assert.That(Page("group_3.html"), Does.Contain("<TD>1</TD><TD>A - X</TD><TD>Imhof, Ingo</TD><TD>K&uuml;hn, Klaus</TD>"))
+        Assert.That(Page("ko_type_3_0_0.html"), Does.Contain("<A HREF='./match_" & final & ".html' class='alderix_ko_ergebnisse'>"))
+        AssertNoPlaceholderLeft("match_" & final & ".html")
+        Assert.That(Page("match_" & final & ".html"), Does.Contain("<TD colspan=4>Sieger: TTC Musterstadt I</TD><TD>1 : 0</TD>"))
+    End Sub
+
+    <Test>
+    Public Sub NavigationOnTopOrLeftInEachClassOrder()
+        Tournament.AddType(40, 1, 0)
+        Tournament.AddType(41, 1, 0)
+        Settings.NavLage = "oben"
+        Settings.TypeSort = 1
+        Settings.AnzKlasseProReihe = "4"
+        Settings.Save()
+        Generate().Dispose()
+        Assert.That(Page("index.html"), Does.Contain("<td><a href='./active_tables.html' class='alderix_nav_link_fix'>Aktive Tische</a></td>"))
+        Assert.That(Page("index.html"), Does.Contain("<td><a href='./type_2.html' class='alderix_nav_link'>Herren Doppel</a></td><td><a href='./type_1.html' class='alderix_nav_link'>Herren Einzel</a></td>"))
+        Assert.That(Page("index.html"), Does.Contain("Klasse 41</a></td></TR><TR><td><a href='./type_3.html' class='alderix_nav_link'>Mannschaft Herren</a></td>"))
+
+        App.Reset()
+        Tournament.Load()
+        Settings.TypeSort = 0
+        Settings.Save()
+        Generate().Dispose()
+        Assert.That(Page("index.html"), Does.Contain("<li><a href='./starters.html' class='alderix_nav_link_fix'>Teilnehmer</a></li>"))
+        Assert.That(Page("index.html"), Does.Contain("<li><a href='./type_1.html' class='alderix_nav_link'>Herren Einzel</a></li>" & vbNewLine & "<li><a href='./type_2.html' class='alderix_nav_link'>Herren Doppel</a></li>"))
+    End Sub
+
+    <Test>
+    Public Sub AFailedDataLoadWritesNoPage()
+        Tournament.Execute("DROP TABLE club", Nothing)
+        App.Start().Dispose()
+        App.Click(App.Window.BT_Generate).Dispose()
+        Assert.That(App.Window.TB_Log.Text, Does.Contain("ABBRUCH bei GrabClubs"))
+        Assert.That(App.Window.TB_Log.Text, Does.Contain("Fehler bei Vereinsermittlung"))
+        Assert.That(App.Window.TB_Log.Text, Does.Not.Contain("Generierung abgeschlossen"))
+        Assert.That(Directory.GetFiles(App.UploadFolder, "*.html").Select(Function(f) Path.GetFileName(f)), [Is].EquivalentTo({"default_left.html", "default_top.html"}))
+    End Sub
+
+    <Test>
+    Public Sub ResetAndCopyLayoutAgainClearTheGeneratedPages()
+        Generate().Dispose()
+        Using d = App.Click(App.Window.BT_Reset, Dialogs.Press("Yes"))
+            Assert.That(d.Text, Does.Contain("Wollen sie wirklich neustarten?"))
+        End Using
+        Assert.That(File.Exists(Path.Combine(App.UploadFolder, "index.html")), [Is].False)
+        Assert.That(File.Exists(Path.Combine(App.UploadFolder, "default_left.html")), [Is].True)
+        Assert.That(File.Exists(Path.Combine(App.UploadFolder, "timestamp.js")), [Is].True)
+
+        File.WriteAllText(Path.Combine(App.UploadFolder, "tooltip.css"), "geändert")
+        App.Click(App.Window.BT_CopyLayoutAgain).Dispose()
+        Assert.That(File.Exists(Path.Combine(App.UploadFolder, "timestamp.js")), [Is].False)
+        Assert.That(Page("tooltip.css"), [Is].EqualTo(File.ReadAllText(Path.Combine(Application.StartupPath, "vorlagen", "default", "tooltip.css"))))
     End Sub
 End Class

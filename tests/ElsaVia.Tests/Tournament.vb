@@ -40,12 +40,14 @@ Friend Module Tournament
     End Function
 
     ''' <summary>A played match: the first player wins 3:1; player 0 is an empty place.</summary>
-    Public Sub AddMatch(type As Integer, group As Integer, nr As Integer, player1 As Integer, player2 As Integer, Optional winner As Integer = -1, Optional parent As Integer = 0)
+    Public Function AddMatch(type As Integer, group As Integer, nr As Integer, player1 As Integer, player2 As Integer, Optional winner As Integer = -1,
+                             Optional parent As Integer = 0, Optional teamSystemMatch As Integer = 0) As Integer
         Static id As Integer = 10000
         id += 1
-        Execute("INSERT INTO matches (Matc_ID, Matc_Type_ID, Matc_Grou_ID, Matc_Nr, Matc_Play1_ID, Matc_Play2_ID, Matc_Winner_ID, Matc_Sets1, Matc_Sets2, Matc_Result, Matc_ResultRaw, Matc_Parent_ID) " &
-                "VALUES (@p0, @p1, @p2, @p3, @p4, @p5, @p6, 3, 1, '3:1', @p7, @p8)", {id, type, group, nr, player1, player2, If(winner = -1, player1, winner), Result, parent})
-    End Sub
+        Execute("INSERT INTO matches (Matc_ID, Matc_Type_ID, Matc_Grou_ID, Matc_Nr, Matc_Play1_ID, Matc_Play2_ID, Matc_Winner_ID, Matc_Sets1, Matc_Sets2, Matc_Result, Matc_ResultRaw, Matc_Parent_ID, Matc_TeSM_ID) " &
+                "VALUES (@p0, @p1, @p2, @p3, @p4, @p5, @p6, 3, 1, '3:1', @p7, @p8, @p9)", {id, type, group, nr, player1, player2, If(winner = -1, player1, winner), Result, parent, teamSystemMatch})
+        Return id
+    End Function
 
     ''' <summary>A whole knockout of the given size in round*1000+match numbering; the first player of each match wins.</summary>
     Public Sub AddKnockout(type As Integer, size As Integer, Optional group As Integer = 999)
