@@ -8,15 +8,15 @@ Imports System.Reflection
 Public Class Dialogs
     Implements IDisposable
 
-    Private ReadOnly answers As New Queue(Of Action(Of Form))
+    Private ReadOnly answers As New List(Of Action(Of Form))
+    ' The window type an answer made by Prepare is for; other answers take any window.
+    Private Shared ReadOnly AnswerFor As New Dictionary(Of Action(Of Form), Type)
     Private ReadOnly answered As New HashSet(Of Form)
     Private WithEvents Timer As New Timer With {.Interval = 50}
     Public ReadOnly Seen As New List(Of String)
 
     Public Sub New(ParamArray answerList As Action(Of Form)())
-        For Each answer In answerList
-            answers.Enqueue(answer)
-        Next
+        answers.AddRange(answerList)
         Timer.Start()
     End Sub
 
@@ -27,7 +27,9 @@ Public Class Dialogs
         answered.Add(f)
         Dim field = f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
         Seen.Add(f.Text & ": " & If(field Is Nothing, "", CStr(field.GetValue(f))))
-        Dim answer As Action(Of Form) = If(answers.Count > 0, answers.Dequeue(), AddressOf Confirm)
+        Dim answer = answers.FirstOrDefault(Function(a) AnswerFor.ContainsKey(a) AndAlso AnswerFor(a) Is f.GetType())
+        If answer Is Nothing Then answer = answers.FirstOrDefault(Function(a) Not AnswerFor.ContainsKey(a))
+        If answer Is Nothing Then answer = AddressOf Confirm Else answers.Remove(answer)
         f.BeginInvoke(Sub() answer(f))
     End Sub
 
@@ -62,12 +64,14 @@ Public Class Dialogs
                End Sub
     End Function
 
-    ''' <summary>Runs a step on a form before the given answer, e.g. to tick its boxes.</summary>
-    Public Shared Function Prepare(Of T As Form)(setUp As Action(Of T), answer As Action(Of Form)) As Action(Of Form)
-        Return Sub(f)
-                   setUp(DirectCast(f, T))
-                   answer(f)
-               End Sub
+    ''' <summary>Answers a window of type T only: runs a step on it, e.g. to tick its boxes, then the given answer.</summary>
+    Public Shared Function Prepare(Of T As Form)(setUp As Action(Of T), Optional answer As Action(Of Form) = Nothing) As Action(Of Form)
+        Dim typed As Action(Of Form) = Sub(f)
+                                           setUp(DirectCast(f, T))
+                                           If answer IsNot Nothing Then answer(f)
+                                       End Sub
+        AnswerFor(typed) = GetType(T)
+        Return typed
     End Function
 
     Public Shared Iterator Function AllControls(parent As Control) As IEnumerable(Of Control)
