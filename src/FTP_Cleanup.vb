@@ -7,6 +7,7 @@ Public Class FTP_Cleanup
     Public Zeitraum As Date
 
     Private Sub BT_Close_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BT_Close.Click
+        Me.Close()
         Me.Dispose()
     End Sub
 

@@ -164,6 +164,10 @@ Public Class UploadTests
             Assert.That(byName, [Is].EqualTo({"Zeltlager Cup", "Demo Open 2026"}))
             Assert.That(afterDelete, [Is].EqualTo({"Zeltlager Cup"}), App.Window.TB_Log.Text)
             Assert.That(Directory.Exists(Tournament), [Is].False)
+            ' Closing the list hands the main window back to the user.
+            Assert.That(Dialogs.WaitFor(Function() App.Window.Enabled, 2), [Is].True, "main window enabled after Schließen")
+            App.Click(App.Window.BT_Generate).Dispose()
+            Assert.That(File.Exists(Path.Combine(App.UploadFolder, "index.html")), [Is].True)
         Finally
             Directory.Delete(other, True)
         End Try
