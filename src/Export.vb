@@ -26,11 +26,11 @@ Public Class Export
         ' holds only an empty alderix-online root.
         If CB_Export_Ausgabe.Checked = True Then
             xmltext += "  <ausgabe>" + vbNewLine
-            xmltext += "     <turniername>" + My.Settings.Turniername_alternativ + "</turniername>" + vbNewLine
+            xmltext += "     <turniername>" + System.Security.SecurityElement.Escape(My.Settings.Turniername_alternativ) + "</turniername>" + vbNewLine
             xmltext &= "     <gruppenraster>" & My.Settings.Gruppenraster & "</gruppenraster>" & vbNewLine
             xmltext &= "     <gruppendetailsuhrzeit>" & My.Settings.GruppendetailsUhrzeit & "</gruppendetailsuhrzeit>" & vbNewLine
             xmltext &= "     <dowinners>" & My.Settings.DoWinners & "</dowinners>" & vbNewLine
-            xmltext += "     <max_winners>" + My.Settings.max_Winners + "</max_winners>" + vbNewLine
+            xmltext += "     <max_winners>" + System.Security.SecurityElement.Escape(My.Settings.max_Winners) + "</max_winners>" + vbNewLine
             xmltext &= "     <only_played_types>" & My.Settings.only_played_types & "</only_played_types>" & vbNewLine
             xmltext &= "     <zeitplan>" & My.Settings.Zeitplan & "</zeitplan>" & vbNewLine
             xmltext &= "     <noqttr>" & My.Settings.NoQTTR & "</noqttr>" & vbNewLine
@@ -43,23 +43,23 @@ Public Class Export
         End If
         If CB_Export_DB.Checked = True Then
             xmltext += "  <db>" + vbNewLine
-            xmltext += "     <pfad>" + My.Settings.Datenbankpfad + "</pfad>" + vbNewLine
-            xmltext += "     <name>" + My.Settings.Datenbankname + "</name>" + vbNewLine
-            xmltext += "     <passwort>" + My.Settings.Datenbankpasswort + "</passwort>" + vbNewLine
-            xmltext += "     <username>" + My.Settings.Datenbankusername + "</username>" + vbNewLine
-            xmltext += "     <port>" + My.Settings.Datenbankport + "</port>" + vbNewLine
+            xmltext += "     <pfad>" + System.Security.SecurityElement.Escape(My.Settings.Datenbankpfad) + "</pfad>" + vbNewLine
+            xmltext += "     <name>" + System.Security.SecurityElement.Escape(My.Settings.Datenbankname) + "</name>" + vbNewLine
+            xmltext += "     <passwort>" + System.Security.SecurityElement.Escape(My.Settings.Datenbankpasswort) + "</passwort>" + vbNewLine
+            xmltext += "     <username>" + System.Security.SecurityElement.Escape(My.Settings.Datenbankusername) + "</username>" + vbNewLine
+            xmltext += "     <port>" + System.Security.SecurityElement.Escape(My.Settings.Datenbankport) + "</port>" + vbNewLine
             xmltext += "  </db>" + vbNewLine
         End If
         If CB_Export_FTP.Checked = True Then
             xmltext += "  <ftp>" + vbNewLine
-            xmltext += "     <host>" + My.Settings.FTP_Host + "</host>" + vbNewLine
-            xmltext += "     <login>" + My.Settings.FTP_Login + "</login>" + vbNewLine
-            xmltext += "     <passwort>" + My.Settings.FTP_Passwort + "</passwort>" + vbNewLine
-            xmltext += "     <remote>" + My.Settings.FTP_Remote + "</remote>" + vbNewLine
+            xmltext += "     <host>" + System.Security.SecurityElement.Escape(My.Settings.FTP_Host) + "</host>" + vbNewLine
+            xmltext += "     <login>" + System.Security.SecurityElement.Escape(My.Settings.FTP_Login) + "</login>" + vbNewLine
+            xmltext += "     <passwort>" + System.Security.SecurityElement.Escape(My.Settings.FTP_Passwort) + "</passwort>" + vbNewLine
+            xmltext += "     <remote>" + System.Security.SecurityElement.Escape(My.Settings.FTP_Remote) + "</remote>" + vbNewLine
             xmltext &= "     <port>" & My.Settings.FTP_Port & "</port>" & vbNewLine
-            xmltext += "     <ssh>" + My.Settings.FTP_SSH + "</ssh>" + vbNewLine
+            xmltext += "     <ssh>" + System.Security.SecurityElement.Escape(My.Settings.FTP_SSH) + "</ssh>" + vbNewLine
             xmltext &= "     <accept_all>" & My.Settings.FTP_accept_all & "</accept_all>" & vbNewLine
-            xmltext += "     <protokoll>" + My.Settings.FTP_Protokoll + "</protokoll>" + vbNewLine
+            xmltext += "     <protokoll>" + System.Security.SecurityElement.Escape(My.Settings.FTP_Protokoll) + "</protokoll>" + vbNewLine
             xmltext &= "     <passiv>" & My.Settings.FTP_passiv & "</passiv>" & vbNewLine
             xmltext &= "     <man_upload>" & My.Settings.man_Upload & "</man_upload>" & vbNewLine
             xmltext += "  </ftp>" + vbNewLine
@@ -67,10 +67,10 @@ Public Class Export
         If CB_Export_Einstellungen.Checked = True Then
             xmltext += "  <einstellungen>" + vbNewLine
             xmltext &= "     <intervall>" & My.Settings.Intervall & "</intervall>" & vbNewLine
-            xmltext += "     <navtextdel>" + My.Settings.NavTextDel + "</navtextdel>" + vbNewLine
-            xmltext += "     <vorlagelayout>" + My.Settings.VorlageLayout + "</vorlagelayout>" + vbNewLine
-            xmltext += "     <navlage>" + My.Settings.NavLage + "</navlage>" + vbNewLine
-            xmltext += "     <anzklasseproreihe>" + My.Settings.AnzKlasseProReihe + "</anzklasseproreihe>" + vbNewLine
+            xmltext += "     <navtextdel>" + System.Security.SecurityElement.Escape(My.Settings.NavTextDel) + "</navtextdel>" + vbNewLine
+            xmltext += "     <vorlagelayout>" + System.Security.SecurityElement.Escape(My.Settings.VorlageLayout) + "</vorlagelayout>" + vbNewLine
+            xmltext += "     <navlage>" + System.Security.SecurityElement.Escape(My.Settings.NavLage) + "</navlage>" + vbNewLine
+            xmltext += "     <anzklasseproreihe>" + System.Security.SecurityElement.Escape(My.Settings.AnzKlasseProReihe) + "</anzklasseproreihe>" + vbNewLine
             xmltext += "  </einstellungen>" + vbNewLine
         End If
         ' The root must be closed after all groups, whichever of them were written.

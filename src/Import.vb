@@ -16,15 +16,14 @@ Public Class Import
             ' NullReferenceException that follows is caught below, logged, and sets ImportFehler.
             xmlElem = xmlDoc.SelectSingleNode("alderix-online/ausgabe")
             Try
-                ' InnerXml returns markup, not plain text, so escaped characters stay escaped: a
-                ' stored "A &amp; B" is assigned as "A &amp; B".
-                My.Settings.Turniername_alternativ = xmlElem.SelectSingleNode("turniername").InnerXml
+                ' InnerText returns plain text, so a stored "A &amp; B" is assigned as "A & B".
+                My.Settings.Turniername_alternativ = xmlElem.SelectSingleNode("turniername").InnerText
                 ' CInt and CBool throw on text they cannot convert. That ends the section at this
                 ' element, and later elements of the section are not assigned.
                 My.Settings.Gruppenraster = CInt(xmlElem.SelectSingleNode("gruppenraster").InnerXml)
                 My.Settings.GruppendetailsUhrzeit = CInt(xmlElem.SelectSingleNode("gruppendetailsuhrzeit").InnerXml)
                 My.Settings.DoWinners = CBool(xmlElem.SelectSingleNode("dowinners").InnerXml)
-                My.Settings.max_Winners = xmlElem.SelectSingleNode("max_winners").InnerXml
+                My.Settings.max_Winners = xmlElem.SelectSingleNode("max_winners").InnerText
                 My.Settings.only_played_types = CBool(xmlElem.SelectSingleNode("only_played_types").InnerXml)
                 My.Settings.Zeitplan = CBool(xmlElem.SelectSingleNode("zeitplan").InnerXml)
                 My.Settings.NoQTTR = CBool(xmlElem.SelectSingleNode("noqttr").InnerXml)
@@ -44,11 +43,11 @@ Public Class Import
         If CB_Import_DB.Checked Then
             xmlElem = xmlDoc.SelectSingleNode("alderix-online/db")
             Try
-                My.Settings.Datenbankpfad = xmlElem.SelectSingleNode("pfad").InnerXml
-                My.Settings.Datenbankname = xmlElem.SelectSingleNode("name").InnerXml
-                My.Settings.Datenbankpasswort = xmlElem.SelectSingleNode("passwort").InnerXml
-                My.Settings.Datenbankusername = xmlElem.SelectSingleNode("username").InnerXml
-                My.Settings.Datenbankport = xmlElem.SelectSingleNode("port").InnerXml
+                My.Settings.Datenbankpfad = xmlElem.SelectSingleNode("pfad").InnerText
+                My.Settings.Datenbankname = xmlElem.SelectSingleNode("name").InnerText
+                My.Settings.Datenbankpasswort = xmlElem.SelectSingleNode("passwort").InnerText
+                My.Settings.Datenbankusername = xmlElem.SelectSingleNode("username").InnerText
+                My.Settings.Datenbankport = xmlElem.SelectSingleNode("port").InnerText
             Catch ex As Exception
                 Main.TB_Log.Text &= Date.Now & " - Fehler beim DB-Import: " & ex.Message & vbCrLf
                 ImportFehler = True
@@ -58,14 +57,14 @@ Public Class Import
         If CB_Import_FTP.Checked Then
             xmlElem = xmlDoc.SelectSingleNode("alderix-online/ftp")
             Try
-                My.Settings.FTP_Host = xmlElem.SelectSingleNode("host").InnerXml
-                My.Settings.FTP_Login = xmlElem.SelectSingleNode("login").InnerXml
-                My.Settings.FTP_Passwort = xmlElem.SelectSingleNode("passwort").InnerXml
-                My.Settings.FTP_Remote = xmlElem.SelectSingleNode("remote").InnerXml
+                My.Settings.FTP_Host = xmlElem.SelectSingleNode("host").InnerText
+                My.Settings.FTP_Login = xmlElem.SelectSingleNode("login").InnerText
+                My.Settings.FTP_Passwort = xmlElem.SelectSingleNode("passwort").InnerText
+                My.Settings.FTP_Remote = xmlElem.SelectSingleNode("remote").InnerText
                 My.Settings.FTP_Port = CInt(xmlElem.SelectSingleNode("port").InnerXml)
-                My.Settings.FTP_SSH = xmlElem.SelectSingleNode("ssh").InnerXml
+                My.Settings.FTP_SSH = xmlElem.SelectSingleNode("ssh").InnerText
                 My.Settings.FTP_accept_all = CBool(xmlElem.SelectSingleNode("accept_all").InnerXml)
-                My.Settings.FTP_Protokoll = xmlElem.SelectSingleNode("protokoll").InnerXml
+                My.Settings.FTP_Protokoll = xmlElem.SelectSingleNode("protokoll").InnerText
                 My.Settings.FTP_passiv = CBool(xmlElem.SelectSingleNode("passiv").InnerXml)
                 My.Settings.man_Upload = CBool(xmlElem.SelectSingleNode("man_upload").InnerXml)
             Catch ex As Exception
@@ -78,10 +77,10 @@ Public Class Import
             xmlElem = xmlDoc.SelectSingleNode("alderix-online/einstellungen")
             Try
                 My.Settings.Intervall = CInt(xmlElem.SelectSingleNode("intervall").InnerXml)
-                My.Settings.NavTextDel = xmlElem.SelectSingleNode("navtextdel").InnerXml
-                My.Settings.VorlageLayout = xmlElem.SelectSingleNode("vorlagelayout").InnerXml
-                My.Settings.NavLage = xmlElem.SelectSingleNode("navlage").InnerXml
-                My.Settings.AnzKlasseProReihe = xmlElem.SelectSingleNode("anzklasseproreihe").InnerXml
+                My.Settings.NavTextDel = xmlElem.SelectSingleNode("navtextdel").InnerText
+                My.Settings.VorlageLayout = xmlElem.SelectSingleNode("vorlagelayout").InnerText
+                My.Settings.NavLage = xmlElem.SelectSingleNode("navlage").InnerText
+                My.Settings.AnzKlasseProReihe = xmlElem.SelectSingleNode("anzklasseproreihe").InnerText
             Catch ex As Exception
                 Main.TB_Log.Text &= Date.Now & " - Fehler beim Import der allgemeinen Einstellungen: " & ex.Message & vbCrLf
                 ImportFehler = True
@@ -162,6 +161,7 @@ Public Class Import
                 End If
             Catch ex As Exception
                 MessageBox.Show("Fehler beim Lesen der Import Datei: " & ex.Message)
+                Me.Close()
             End Try
         End If
     End Sub

@@ -58,7 +58,9 @@ Public Class StartTests
     Public Sub ExportWritesTheCheckedSectionsAndImportReadsThemBack()
         Dim file = Path.Combine(Path.GetTempPath(), "elsavia-export.xml")
         IO.File.Delete(file)
-        Settings.Turniername_alternativ = "Export-Turnier"
+        ' XML's reserved characters come back as they were.
+        Const name As String = "Export & <Turnier>"
+        Settings.Turniername_alternativ = name
         Settings.FTP_Host = "ftp.example.org"
         Settings.Save()
         App.Start().Dispose()
@@ -68,7 +70,7 @@ Public Class StartTests
                   Dialogs.ChooseFile(file)).Dispose()
         Dim xml As New XmlDocument
         xml.Load(file)
-        Assert.That(xml.SelectSingleNode("alderix-online/ausgabe/turniername").InnerText, [Is].EqualTo("Export-Turnier"))
+        Assert.That(xml.SelectSingleNode("alderix-online/ausgabe/turniername").InnerText, [Is].EqualTo(name))
         Assert.That(xml.SelectSingleNode("alderix-online/ftp"), [Is].Null)
         Assert.That(xml.SelectSingleNode("alderix-online/db/name").InnerText, [Is].EqualTo("alderix_demo"))
 
@@ -82,8 +84,8 @@ Public Class StartTests
                                                        End Sub, Dialogs.Press("Import")))
             Assert.That(d.Text, Does.Contain("Import erfolgreich abgeschlossen!"))
         End Using
-        Assert.That(Settings.Turniername_alternativ, [Is].EqualTo("Export-Turnier"))
-        Assert.That(App.Window.TB_Turniername.Text, [Is].EqualTo("Export-Turnier"))
+        Assert.That(Settings.Turniername_alternativ, [Is].EqualTo(name))
+        Assert.That(App.Window.TB_Turniername.Text, [Is].EqualTo(name))
         Assert.That(Settings.Datenbankpfad, [Is].EqualTo("geändert"))
     End Sub
 
