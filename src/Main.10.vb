@@ -15,18 +15,19 @@ Partial Public Class Main
         ' folder.
         If System.IO.File.Exists(Application.StartupPath + Path.DirectorySeparatorChar + "upload" + Path.DirectorySeparatorChar + TB_DB_Name.Text.Replace("alderix_", "").Trim + Path.DirectorySeparatorChar + "Hashes.txt") Then
             Try
-                Dim file As New System.IO.StreamReader(Application.StartupPath + Path.DirectorySeparatorChar + "upload" + Path.DirectorySeparatorChar + TB_DB_Name.Text.Replace("alderix_", "").Trim + Path.DirectorySeparatorChar + "Hashes.txt")
-                Do
-                    nextLine = file.ReadLine()
-                    If Not nextLine Is Nothing Then
-                        values = nextLine.Split(";")
-                        ' Only lines with exactly one ";" count. Add throws on a repeated file
-                        ' name; the Catch then shows the message, and the entries read before that
-                        ' line stay.
-                        If values.Count = 2 Then FileHashes.Add(values(0).Trim, values(1).Trim)
-                    End If
-                Loop Until nextLine Is Nothing
-                file.Close()
+                Using file As New System.IO.StreamReader(Application.StartupPath + Path.DirectorySeparatorChar + "upload" + Path.DirectorySeparatorChar + TB_DB_Name.Text.Replace("alderix_", "").Trim + Path.DirectorySeparatorChar + "Hashes.txt")
+                    Do
+                        nextLine = file.ReadLine()
+                        If Not nextLine Is Nothing Then
+                            values = nextLine.Split(";")
+                            ' Only lines with exactly one ";" count. Add throws on a repeated file
+                            ' name; the Catch then shows the message, and the entries read before that
+                            ' line stay.
+                            If values.Count = 2 Then FileHashes.Add(values(0).Trim, values(1).Trim)
+                        End If
+                    Loop Until nextLine Is Nothing
+                    file.Close()
+                End Using
             Catch ex As Exception
                 MessageBox.Show("Fehler beim Lesen der Hashes.txt Datei: " + ex.Message)
             End Try
@@ -673,11 +674,11 @@ Partial Public Class Main
     End Function
 
     Function ShortNavi(Name As String) As String
-        ' Every entry must be non-empty. An empty box or a trailing ";" yields "", and Replace
-        ' throws ArgumentException on an empty search string.
+        ' Empty entries, from an empty box or a trailing ";", are skipped: Replace throws
+        ' ArgumentException on an empty search string.
         Dim substrings As String() = TB_NavTextDel.Text.Split(";")
         For Each substr As String In substrings
-            Name = Name.Replace(substr, "")
+            If substr <> "" Then Name = Name.Replace(substr, "")
         Next
         ' This is a single pass: two spaces become one, but three become two.
         Name = Name.Replace("  ", " ")

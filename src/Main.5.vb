@@ -122,7 +122,7 @@ Partial Public Class Main
                 'System Poule/KO needs some special treatment in terms of KOSize
                 If _Type.Syst_ID = 5 Or _Type.Syst_ID = 12 Then
                     _Type.KOSize = checkKOSize(_Type.Id)
-                ElseIf _Type.KOSize = 0 And (_Type.Syst_ID = 0 Or _Type.Id = 3 Or _Type.Syst_ID = 6) Then
+                ElseIf _Type.KOSize = 0 And (_Type.Syst_ID = 0 Or _Type.Syst_ID = 3 Or _Type.Syst_ID = 6) Then
                     _Type.KOSize = checkKOSize(_Type.Id)
                 End If
 

@@ -206,7 +206,7 @@ Partial Public Class Main
                         ElseIf AllTypes(TypeID).Kind = 4 Then
                             ' This link must match the file name saved below, "match_" plus
                             ' Matc_ID plus ".html".
-                            KOHTML = KOHTML.Replace("%" & MatchLine("Matc_Nr") & "%", "<A HREF='./match_" & MatchLine("Matc_ID") & ".html' class='alderix_ko_ergebnisse'>" & MatchLine("matc_resultteam1") & " : " & MatchLine("matc_resultteam2") & "</SPAN>")
+                            KOHTML = KOHTML.Replace("%" & MatchLine("Matc_Nr") & "%", "<A HREF='./match_" & MatchLine("Matc_ID") & ".html' class='alderix_ko_ergebnisse'>" & MatchLine("matc_resultteam1") & " : " & MatchLine("matc_resultteam2") & "</A>")
                         Else
                             ' In the tooltip, each "," of the raw result becomes a line break and
                             ' each "=" becomes " : ". For example, "11=5,9=11" shows as "11 : 5"
@@ -225,7 +225,7 @@ Partial Public Class Main
                     ElseIf MatchLine("Matc_Winner_ID") = 0 And AllTypes(TypeID).Kind = 4 And (CheckNull(Of Integer)(MatchLine, "matc_resultteam1", 0) <> 0 Or CheckNull(Of Integer)(MatchLine, "matc_resultteam2", 0) <> 0) Then
                         ' A Kind 4 match with no winner yet, but a non-zero team score, still gets
                         ' a linked result and its own detail page.
-                        KOHTML = KOHTML.Replace("%" & MatchLine("Matc_Nr") & "%", "<A HREF='./match_" & MatchLine("Matc_ID") & ".html' class='alderix_ko_ergebnisse'>" & MatchLine("matc_resultteam1") & " : " & MatchLine("matc_resultteam2") & "</SPAN>")
+                        KOHTML = KOHTML.Replace("%" & MatchLine("Matc_Nr") & "%", "<A HREF='./match_" & MatchLine("Matc_ID") & ".html' class='alderix_ko_ergebnisse'>" & MatchLine("matc_resultteam1") & " : " & MatchLine("matc_resultteam2") & "</A>")
                         CompleteHTML = ReplaceCommonHTMLs(BaseHTML, "")
                         CompleteHTML = CompleteHTML.Replace("%HTML_CONTENT%", "<span class='alderix_gruppen_ueberschrift'>" & sTitle & " - Einzelergebnis</span><br /><br >" & AllLinksHTML(TypeID) & "<br />" & GnC_TeamMatch(MatchLine("Matc_ID"), MatchLine("Matc_Play1_ID"), MatchLine("Matc_Play2_ID"), MatchLine("Matc_Winner_ID")))
                         SaveHTML(My.Settings.Datenbankname.Replace("alderix_", ""), "match_" & MatchLine("Matc_ID"), HTMLConvert(CompleteHTML), ".html")

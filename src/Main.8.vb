@@ -42,9 +42,9 @@ Partial Public Class Main
                     tmpHTML = tmpHTML & "</TD>"
                 End If
                 ' Player IDs and Type_Kind must not be null, or the cast throws and the whole page
-                ' is skipped. The raw result "11=8,9=11" is shown as "11:8 | 9:11". A null raw
-                ' result has no Replace member and also aborts the page.
-                tmpHTML += "<TD>" & GetPlayerName(CType(row.Item("Matc_Play1_ID"), Integer), CType(row.Item("Type_Kind"), Integer), False) & "</TD><TD>" & GetPlayerName(CType(row.Item("Matc_Play2_ID"), Integer), CType(row.Item("Type_Kind"), Integer), False) & "</TD><TD>" & row.Item("Matc_ResultRaw").Replace("=", ":").Replace(",", " | ") & "</TD><TD>" & row.Item("Matc_Result") & "</TD></TR>" & vbCrLf
+                ' is skipped. The raw result "11=8,9=11" is shown as "11:8 | 9:11"; a null raw
+                ' result of a match not yet played is shown empty.
+                tmpHTML += "<TD>" & GetPlayerName(CType(row.Item("Matc_Play1_ID"), Integer), CType(row.Item("Type_Kind"), Integer), False) & "</TD><TD>" & GetPlayerName(CType(row.Item("Matc_Play2_ID"), Integer), CType(row.Item("Type_Kind"), Integer), False) & "</TD><TD>" & CheckNull(Of String)(row, "Matc_ResultRaw", "").Replace("=", ":").Replace(",", " | ") & "</TD><TD>" & row.Item("Matc_Result") & "</TD></TR>" & vbCrLf
             Next
             tmpHTML = tmpHTML & "</TABLE>" & vbCrLf
 

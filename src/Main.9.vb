@@ -277,10 +277,10 @@ Partial Public Class Main
         tmp &= "<?xml version='1.0' encoding='utf-8'?>" & vbNewLine
         tmp &= "<item>" & vbNewLine
         ' Spaces in the title become underscores, so "Open Cup" gives an id beginning "Open_Cup_".
-        tmp &= "     <id>" & titel.Replace(" ", "_") & "_" & datum & "</id>" & vbNewLine
-        tmp &= "     <turniername>" & HTML_TITLE & "</turniername>" & vbNewLine
+        tmp &= "     <id>" & System.Security.SecurityElement.Escape(titel.Replace(" ", "_")) & "_" & datum & "</id>" & vbNewLine
+        tmp &= "     <turniername>" & System.Security.SecurityElement.Escape(HTML_TITLE) & "</turniername>" & vbNewLine
         tmp &= "     <datum>" & datum & "</datum>" & vbNewLine
-        tmp &= "     <ort>" & GetTourort() & "</ort>" & vbNewLine
+        tmp &= "     <ort>" & System.Security.SecurityElement.Escape(GetTourort()) & "</ort>" & vbNewLine
         tmp &= "     <update>" & Date.Now & "</update>" & vbNewLine
         tmp &= "</item>" & vbNewLine
         Return tmp
@@ -363,9 +363,9 @@ Partial Public Class Main
         If (copySubDirs) Then
             For Each tempdir As System.IO.DirectoryInfo In dirs
                 ' The relative names are passed on because DirectoryCopy adds the vorlagen and
-                ' upload roots itself. Overwrite is not passed, so subfolders fall back to False.
+                ' upload roots itself. Overwrite is passed on to the subfolders.
                 Dim temppath As String = System.IO.Path.Combine(relDestDirName, tempdir.Name)
-                DirectoryCopy(System.IO.Path.Combine(sourceDirName, tempdir.Name), temppath, copySubDirs)
+                DirectoryCopy(System.IO.Path.Combine(sourceDirName, tempdir.Name), temppath, copySubDirs, Overwrite)
             Next tempdir
         End If
     End Sub

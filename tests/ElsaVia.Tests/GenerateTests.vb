@@ -29,6 +29,9 @@ Public Class GenerateTests
 
     <Test>
     Public Sub GeneratingWritesTheWholeSiteOfTheDemoTournament()
+        ' An empty entry in the list of words to drop from the navigation is skipped.
+        Settings.NavTextDel = "Einzel;"
+        Settings.Save()
         Generate().Dispose()
         For Each name In {"index.html", "active_tables.html", "starters.html", "winners.html", "zeitplan.html", "type_1.html", "type_2.html", "type_3.html",
                           "group_1.html", "group_2.html", "group_3.html", "ko_type_1_0_0.html", "ko_type_2_0_0.html"}
@@ -181,9 +184,16 @@ Public Class GenerateTests
             Tournament.Execute("INSERT INTO playerpergroup (PPGr_Grou_ID, PPGr_Play_ID, PPGr_Position, PPGr_Games, PPGr_Buchholz, PPGr_FeinBuchholz) VALUES (9, @p0, @p0, '1 : 0', @p1, @p2)", {position, 10 - position, 30 - position})
         Next
         Tournament.AddMatch(36, 9, 1, 1, 2)
+        ' A match not yet played, whose raw result is still NULL.
+        Tournament.Execute("ALTER TABLE matches MODIFY Matc_ResultRaw VARCHAR(100) NULL", Nothing)
+        Tournament.Execute("UPDATE matches SET Matc_ResultRaw = NULL, Matc_Winner_ID = 0 WHERE Matc_ID = @p0", {Tournament.AddMatch(36, 9, 2, 3, 4)})
         Tournament.Execute("UPDATE type SET Type_KOSize = 2 WHERE Type_Id = 3", Nothing)
         Dim final = Tournament.AddMatch(3, 999, 1001, 1000001, 1000002)
         Tournament.AddMatch(3, 999, 1, 9, 11, parent:=final, teamSystemMatch:=1)
+        ' A team final still going on: no winner, but a score.
+        Tournament.AddType(37, 4, 2)
+        Dim running = Tournament.AddMatch(37, 999, 1001, 1000001, 1000002, winner:=0)
+        Tournament.Execute("UPDATE matches SET Matc_ResultTeam1 = 2 WHERE Matc_ID = @p0", {running})
         Generate().Dispose()
         AssertNoPlaceholderLeft("type_36.html")
         Assert.That(Page("type_36.html"), Does.Contain("Klasse 36 - Schweizer System"))
@@ -193,7 +203,8 @@ Public Class GenerateTests
         ' The team group page lists each team match with its single matches.
         Assert.That(Page("group_3.html"), Does.Contain("TTC Musterstadt I gegen TSV Beispielhausen I"))
         Assert.That(Page("group_3.html"), Does.Contain("<TD>1</TD><TD>A - X</TD><TD>Imhof, Ingo</TD><TD>K&uuml;hn, Klaus</TD>"))
-        Assert.That(Page("ko_type_3_0_0.html"), Does.Contain("<A HREF='./match_" & final & ".html' class='alderix_ko_ergebnisse'>"))
+        Assert.That(Page("ko_type_3_0_0.html"), Does.Contain("<A HREF='./match_" & final & ".html' class='alderix_ko_ergebnisse'>0 : 0</A>"))
+        Assert.That(Page("ko_type_37_0_0.html"), Does.Contain("<A HREF='./match_" & running & ".html' class='alderix_ko_ergebnisse'>2 : 0</A>"))
         AssertNoPlaceholderLeft("match_" & final & ".html")
         Assert.That(Page("match_" & final & ".html"), Does.Contain("<TD colspan=4>Sieger: TTC Musterstadt I</TD><TD>1 : 0</TD>"))
     End Sub
