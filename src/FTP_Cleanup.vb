@@ -79,6 +79,7 @@ Public Class FTP_Cleanup
                     ' The folder is removed with its contents. EscapeFileMask keeps wildcard
                     ' characters in folder names literal.
                     removeResult = session.RemoveFiles(RemotePath.EscapeFileMask(Path_new & ListView1.Items(ListView1.FocusedItem.Index).SubItems(3).Text))
+                    removeResult.Check()
                 End Using
             Catch ex As Exception
                 ' A failure is only logged, and the list is still reloaded below.
@@ -142,10 +143,10 @@ Public Class FTP_Cleanup
     End Sub
 
     ''' <summary>
-    ''' Also fires when the selection is cleared, so the button stays enabled then.
+    ''' Also fires when the selection is cleared, which disables the button again.
     ''' </summary>
     Private Sub ListView1_SelectedIndexChanged(sender As System.Object, e As System.EventArgs) Handles ListView1.SelectedIndexChanged
-        BT_Delete.Enabled = True
+        BT_Delete.Enabled = ListView1.SelectedItems.Count > 0
     End Sub
 
     'lädt die Turnierheader aller Turnierverzeichnisse.
@@ -194,30 +195,34 @@ Public Class FTP_Cleanup
                     If session.FileExists(RemotePath.EscapeFileMask(Path_new & folderInfo.Name & "/turnierinfo.xml")) Then
                         Console.WriteLine("Ist Turnierverzeichnis: {0}", folderInfo.Name)
 
-                        xmlstream = session.GetFile(RemotePath.EscapeFileMask(Path_new & folderInfo.Name & "/turnierinfo.xml"))
-                        Console.WriteLine("-1-")
-                        ' Disposing the reader also closes the download stream before the next
-                        ' session call.
-                        Using sr As StreamReader = New StreamReader(xmlstream)
-                            ' xmldata is reused; Load replaces the previous folder's content.
-                            xmldata.Load(sr)
-                        End Using
-                        Console.WriteLine("-2-")
-                        ' turniername and datum must exist. If one is missing, the exception ends
-                        ' the whole loop, and rows added so far stay.
-                        With ListView1.Items.Add(xmldata.GetElementsByTagName("turniername")(0).InnerText.ToString)
-                            .SubItems.Add(xmldata.GetElementsByTagName("datum")(0).InnerText.ToString)
-                            If xmldata.GetElementsByTagName("update").Count > 0 Then
-                                .SubItems.Add(xmldata.GetElementsByTagName("update")(0).InnerText.ToString)
-                            Else
-                                ' "-" fails DateTime.Parse in the comparer and sorts as the lowest
-                                ' date.
-                                .SubItems.Add("-")
-                            End If
-                            ' Column 3 holds only the folder name, which the delete appends to
-                            ' Path_new.
-                            .SubItems.Add(folderInfo.Name)
-                        End With
+                        Try
+                            xmlstream = session.GetFile(RemotePath.EscapeFileMask(Path_new & folderInfo.Name & "/turnierinfo.xml"))
+                            Console.WriteLine("-1-")
+                            ' Disposing the reader also closes the download stream before the next
+                            ' session call.
+                            Using sr As StreamReader = New StreamReader(xmlstream)
+                                ' xmldata is reused; Load replaces the previous folder's content.
+                                xmldata.Load(sr)
+                            End Using
+                            Console.WriteLine("-2-")
+                            ' turniername and datum must exist. If one is missing, this folder is
+                            ' skipped and the loop goes on with the next one.
+                            With ListView1.Items.Add(xmldata.GetElementsByTagName("turniername")(0).InnerText.ToString)
+                                .SubItems.Add(xmldata.GetElementsByTagName("datum")(0).InnerText.ToString)
+                                If xmldata.GetElementsByTagName("update").Count > 0 Then
+                                    .SubItems.Add(xmldata.GetElementsByTagName("update")(0).InnerText.ToString)
+                                Else
+                                    ' "-" fails DateTime.Parse in the comparer and sorts as the lowest
+                                    ' date.
+                                    .SubItems.Add("-")
+                                End If
+                                ' Column 3 holds only the folder name, which the delete appends to
+                                ' Path_new.
+                                .SubItems.Add(folderInfo.Name)
+                            End With
+                        Catch ex As Exception
+                            Main.TB_Log.Text += Date.Now & " - Turnierinfo in " & folderInfo.Name & " nicht lesbar: " & ex.Message & vbCrLf
+                        End Try
 
                     End If
                 Next

@@ -204,6 +204,7 @@ Partial Public Class Main
 
     Private Sub TB_FTP_Remote_TextChanged(sender As System.Object, e As System.EventArgs) Handles TB_FTP_Remote.Leave
         ' Only one leading and one trailing slash are removed, e.g. "//a/" becomes "/a".
+        TB_FTP_Remote.Text = TB_FTP_Remote.Text.Trim()
         If TB_FTP_Remote.Text.Trim().StartsWith("/") Then TB_FTP_Remote.Text = TB_FTP_Remote.Text.Remove(0, 1)
         If TB_FTP_Remote.Text.Trim().EndsWith("/") Then TB_FTP_Remote.Text = TB_FTP_Remote.Text.Remove(TB_FTP_Remote.Text.Count - 1, 1)
         My.Settings.FTP_Remote = TB_FTP_Remote.Text
@@ -508,6 +509,8 @@ Partial Public Class Main
                     ' EscapeFileMask makes WinSCP treat *, ? and [ in file names literally. The
                     ' third argument False keeps the local files after upload.
                     transferResult = session.PutFiles(session.EscapeFileMask(f_pfad & Datei.Trim()), FTP_REMOTE, False, transferOptions)
+                    ' Check() throws on a failed file, so the Catch below reports the upload as failed.
+                    transferResult.Check()
                     TS_ProgressBar.Value = TS_ProgressBar.Value + TS_ProgressBar.Step
                     Refresh()
                 Next

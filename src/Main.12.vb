@@ -90,7 +90,7 @@ Partial Public Class Main
                 Dim transferOptions As New TransferOptions
                 transferOptions.TransferMode = TransferMode.Binary
                 'Alle Kinder mit Wildcards löschen
-                session.RemoveFiles(session.EscapeFileMask(FTPpath + ".."))
+                session.RemoveFiles(session.EscapeFileMask(FTPpath) + "*").Check()
                 TB_Log.Text &= DateTime.Now & " - Löschen erfolgreich." & vbNewLine
             End Using
             ' -1 is the integer value of True, so callers can treat the result as a Boolean. 0
@@ -230,6 +230,8 @@ Partial Public Class Main
         Catch ex As Exception
             TB_Log.Text &= DateTime.Now & " - access.xml nicht gefunden. Button 'Turniere löschen' bleibt gesperrt." & ex.ToString & vbNewLine
             Return False
+        Finally
+            System.IO.File.Delete(tmpDirectory)
         End Try
     End Function
 

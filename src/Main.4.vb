@@ -136,6 +136,7 @@ Partial Public Class Main
             Me.Refresh()
             If Not FTP_CreateDir() Then
                 MsgBox("FTP-Verzeichnis nicht erreichbar/erstellbar!Abbruch!", MsgBoxStyle.Critical)
+                If TimerOff Then Timer1.Enabled = True
                 Exit Sub
             End If
         End If

@@ -122,7 +122,8 @@ Namespace WinSCP
 
         Public Sub CreateDirectory(path As String)
             If ftp IsNot Nothing Then
-                ftp.CreateDirectory(path)
+                ' FluentFTP answers a refused MKD (550) with False, as if the folder were there.
+                If Not ftp.CreateDirectory(path) AndAlso Not ftp.DirectoryExists(path) Then Throw New IOException("Cannot create folder: " & path)
             Else
                 sftp.CreateDirectory(path)
             End If

@@ -29,6 +29,10 @@ Public Class UploadTests
         Return App.Click(App.Window.BT_FTP_Test)
     End Function
 
+    Private Shared Sub Chmod(folder As String, mode As String)
+        Process.Start("chmod", mode & " " & folder).WaitForExit()
+    End Sub
+
     Private Shared Function Uploads() As Integer
         Return Text.RegularExpressions.Regex.Matches(App.Window.TB_Log.Text, "Hochladen erfolgreich").Count
     End Function
@@ -100,6 +104,18 @@ Public Class UploadTests
     End Sub
 
     <Test>
+    Public Sub AFileTheServerRefusesFailsTheUpload()
+        TestFtp("FTP").Dispose()
+        App.Click(App.Window.BT_Generate).Dispose()
+        ' A folder where index.html should go: the server refuses that file.
+        Directory.CreateDirectory(Path.Combine(Tournament, "index.html"))
+        App.Click(App.Window.BT_MUpload).Dispose()
+        Assert.That(Uploads(), [Is].EqualTo(0))
+        Assert.That(App.Window.TB_Log.Text, Does.Contain("Hochladen nicht erfolgreich"))
+        Assert.That(File.ReadAllText(Path.Combine(App.UploadFolder, "Hashes.txt")), Does.Not.Contain("index.html;"), "sent again next time")
+    End Sub
+
+    <Test>
     Public Sub ManualModeCopiesTheChangedFilesInstead()
         Dim folder = Path.Combine(Application.StartupPath, "manueller_upload")
         For Each old In Directory.GetFiles(folder, "*.html")
@@ -125,6 +141,23 @@ Public Class UploadTests
         Assert.That(App.Window.Timer1.Enabled, [Is].True)
         Assert.That(App.Window.Timer1.Interval, [Is].EqualTo(5 * 60 * 1000))
         Assert.That(App.Window.TP_DB.Enabled, [Is].False)
+
+        ' A later run that cannot create the FTP folder leaves the automatic mode running.
+        Directory.Delete(Tournament, True)
+        Try
+            Chmod(ServerFolder, "555")
+            Using d As New Dialogs(Sub(box)
+                                       App.Window.Timer1.Interval = 60 * 60 * 1000
+                                       Dialogs.Confirm(box)
+                                   End Sub)
+                App.Window.Timer1.Interval = 100
+                Assert.That(Dialogs.WaitFor(Function() d.Pending = 0), [Is].True)
+                Assert.That(d.Text, Does.Contain("FTP-Verzeichnis nicht erreichbar"), App.Window.TB_Log.Text)
+            End Using
+            Assert.That(Dialogs.WaitFor(Function() App.Window.Timer1.Enabled, 5), [Is].True)
+        Finally
+            Chmod(ServerFolder, "755")
+        End Try
         App.Click(App.Window.BT_Autorun).Dispose()
         Assert.That(App.Window.Timer1.Enabled, [Is].False)
         Assert.That(App.Window.TP_DB.Enabled, [Is].True)
