@@ -15,7 +15,7 @@ Public Class FTP_Cleanup
     ''' Runs on Shown rather than Load, so the period dialog opens once this form is visible.
     ''' Path_new is only appended to, so it relies on this running once.
     ''' </summary>
-    Private Sub FTP_Cleanup_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Shown
+    Private Sub FTP_Cleanup_Shown(sender As System.Object, e As System.EventArgs) Handles MyBase.Shown
 
         Dim FTP_PATH_Array = Main.FTP_PATH.Split("/")
 

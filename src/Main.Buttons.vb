@@ -7,7 +7,7 @@ Imports WinSCP
 Partial Public Class Main
     Inherits System.Windows.Forms.Form
 
-    Private Sub BT_Start_Click(sender As Object, e As EventArgs) Handles BT_Generate.Click
+    Private Sub BT_Generate_Click(sender As Object, e As EventArgs) Handles BT_Generate.Click
         Dim HTML_Layout_Filename As String
         '##### Bestimmung des Layout
         If RB_NavLageLinks.Checked Then
@@ -62,22 +62,22 @@ Partial Public Class Main
         ElseIf Not Grab_PlayerperGroup() Then
             TB_Log.Text &= "Fehler bei Ermittlung der Spieler/Teams pro Gruppe" & vbNewLine
         Else
-            GnC_ActiveTables()
-            GnC_Teilnehmer()
-            GnC_Winners()
-            GnC_Zeitplan()
-            FT1 = SaveHTML(My.Settings.Datenbankname.Replace("alderix_", ""), "turnierinfo", GnC_Turnierinfo(), ".xml")
+            Create_ActiveTables()
+            Create_Teilnehmer()
+            Create_Winners()
+            Create_Zeitplan()
+            FT1 = SaveHTML(My.Settings.Datenbankname.Replace("alderix_", ""), "turnierinfo", Create_Turnierinfo(), ".xml")
             '##### PER kategorie Generierungen
             For Each Schluessel As Short In AllTypes.Keys
-                GnC_Groups(Schluessel)
+                Create_Groups(Schluessel)
             Next
             ' Group pages for every category are generated in the loop above before any knockout
             ' page is generated here.
             For Each Schluessel As Short In AllTypes.Keys
                 ' Sub-bracket number 0 produces the complete bracket. The consolation bracket is
                 ' only built when a bracket exists at all.
-                If AllTypes(Schluessel).KOSize > 0 Then GnC_KO(Schluessel, KOCreateMode.normal, AllTypes(Schluessel).DritterPlatz, AllTypes(Schluessel).KomplettKO, 0)
-                If AllTypes(Schluessel).KOSize > 0 And AllTypes(Schluessel).Trostrunde <> 0 Then GnC_KO(Schluessel, KOCreateMode.Trost, 0, AllTypes(Schluessel).KomplettKO, 0)
+                If AllTypes(Schluessel).KOSize > 0 Then Create_KO(Schluessel, KOCreateMode.normal, AllTypes(Schluessel).DritterPlatz, AllTypes(Schluessel).KomplettKO, 0)
+                If AllTypes(Schluessel).KOSize > 0 And AllTypes(Schluessel).Trostrunde <> 0 Then Create_KO(Schluessel, KOCreateMode.Trost, 0, AllTypes(Schluessel).KomplettKO, 0)
                 ' Large brackets are also split into sub-brackets numbered 1 to Anzahl. For
                 ' example, KOSize 64 gives sub-brackets 1 and 2, and any larger size gives 1 to 4,
                 ' each with its own consolation bracket when Trostrunde is set.
@@ -89,17 +89,17 @@ Partial Public Class Main
                         Anzahl = 4 '#### 2xTeiler !!! KOSize darf nicht kleiner als 32 sein für 3 Unter KO's
                     End If
                     For loopAnzahl As Integer = 1 To Anzahl
-                        GnC_KO(Schluessel, KOCreateMode.normal, AllTypes(Schluessel).DritterPlatz, AllTypes(Schluessel).KomplettKO, loopAnzahl)
-                        If AllTypes(Schluessel).Trostrunde <> 0 Then GnC_KO(Schluessel, KOCreateMode.Trost, 0, AllTypes(Schluessel).KomplettKO, loopAnzahl)
+                        Create_KO(Schluessel, KOCreateMode.normal, AllTypes(Schluessel).DritterPlatz, AllTypes(Schluessel).KomplettKO, loopAnzahl)
+                        If AllTypes(Schluessel).Trostrunde <> 0 Then Create_KO(Schluessel, KOCreateMode.Trost, 0, AllTypes(Schluessel).KomplettKO, loopAnzahl)
                     Next
                 End If
                 '#### eigene KO's
                 If AllTypes(Schluessel).Syst_ID = 5 Then
-                    GnC_KO(Schluessel, KOCreateMode.normal, AllTypes(Schluessel).DritterPlatz, AllTypes(Schluessel).KomplettKO, 0)
-                    GnC_KO(Schluessel, KOCreateMode.Trost, AllTypes(Schluessel).DritterPlatz, AllTypes(Schluessel).KomplettKO, 0)
+                    Create_KO(Schluessel, KOCreateMode.normal, AllTypes(Schluessel).DritterPlatz, AllTypes(Schluessel).KomplettKO, 0)
+                    Create_KO(Schluessel, KOCreateMode.Trost, AllTypes(Schluessel).DritterPlatz, AllTypes(Schluessel).KomplettKO, 0)
                 End If
-                If AllTypes(Schluessel).Syst_ID = 12 Then GnC_KO(Schluessel, KOCreateMode.normal, AllTypes(Schluessel).DritterPlatz, AllTypes(Schluessel).KomplettKO, 0)
-                If AllTypes(Schluessel).Syst_ID = 13 Then GnC_KO(Schluessel, KOCreateMode.normal, AllTypes(Schluessel).DritterPlatz, AllTypes(Schluessel).KomplettKO, 0)
+                If AllTypes(Schluessel).Syst_ID = 12 Then Create_KO(Schluessel, KOCreateMode.normal, AllTypes(Schluessel).DritterPlatz, AllTypes(Schluessel).KomplettKO, 0)
+                If AllTypes(Schluessel).Syst_ID = 13 Then Create_KO(Schluessel, KOCreateMode.normal, AllTypes(Schluessel).DritterPlatz, AllTypes(Schluessel).KomplettKO, 0)
             Next
             '##### Laden des Haupt Content Layouts
             Dim ContentHTML As String = ReplaceCommonHTMLs(BaseHTML, "")

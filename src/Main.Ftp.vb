@@ -61,7 +61,7 @@ Partial Public Class Main
         Dim KORounds As Int16
     End Structure
 
-    '### KO-Phase, an GnC_KO als Trostrunde übergeben (1 = Trostrunde)
+    '### KO-Phase, an Create_KO als Trostrunde übergeben (1 = Trostrunde)
     Enum KOCreateMode As Short
         normal = 0
         Trost = 1
@@ -179,18 +179,18 @@ Partial Public Class Main
         'Ist der Datensatz in access.xml ausreichend, wird der Löschbutton aktiviert
         'temp wird die Datei access.xml in einen temp Tempfile geladen und dann gelesen.
 
-        Dim tmpDirectory As String = System.IO.Path.GetTempFileName()
+        Dim tmpFile As String = System.IO.Path.GetTempFileName()
 
         'wo befindet sich die access.xml??
-        Dim remoteDirectory As String = ""
+        Dim remoteFile As String = ""
         ' Example: "/web/kreis/" splits into "", "web", "kreis", "". Joining all parts but the
         ' last two gives "/web/", so access.xml is read from the parent of the tournament folder.
         Dim tmpArr() As String = FTPRegex(My.Settings.FTP_Remote).Split("/"c)
 
         For x = 0 To tmpArr.Length - 3
-            remoteDirectory &= tmpArr(x) & "/"
+            remoteFile &= tmpArr(x) & "/"
         Next
-        remoteDirectory &= "access.xml"
+        remoteFile &= "access.xml"
 
         Try
             'FTP-Zugangsdaten in SessionOptions übertragen
@@ -200,13 +200,13 @@ Partial Public Class Main
                 session.Open(mySessionOptions)
                 ' Check() throws if the transfer failed, so a missing access.xml goes to the Catch
                 ' and returns False.
-                session.GetFiles(remoteDirectory, tmpDirectory, False, Nothing).Check()
+                session.GetFiles(remoteFile, tmpFile, False, Nothing).Check()
                 'nun die Datei laden und lesen.
                 Dim xmlDoc As New XmlDocument()
                 ' Without a resolver, the document cannot load external DTDs or entities while it
                 ' is parsed.
                 xmlDoc.XmlResolver = Nothing
-                xmlDoc.Load(tmpDirectory)
+                xmlDoc.Load(tmpFile)
                 ' Only direct children of the root element are read. If a tag occurs twice, the
                 ' last one wins. A missing "enabled" tag leaves DelTurniereOK at its previous
                 ' value.
@@ -224,14 +224,14 @@ Partial Public Class Main
                     End If
                 Next
                 'und die TMP-Datei wieder löschen
-                System.IO.File.Delete(tmpDirectory)
+                System.IO.File.Delete(tmpFile)
             End Using
             Return True
         Catch ex As Exception
             TB_Log.Text &= DateTime.Now & " - access.xml nicht gefunden. Button 'Turniere löschen' bleibt gesperrt." & ex.ToString & vbNewLine
             Return False
         Finally
-            System.IO.File.Delete(tmpDirectory)
+            System.IO.File.Delete(tmpFile)
         End Try
     End Function
 

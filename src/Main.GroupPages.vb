@@ -17,10 +17,10 @@ Partial Public Class Main
     ''' Writes the active-tables page from every match flagged as playing. Any exception is logged,
     ''' and no file is saved for this run.
     ''' </summary>
-    Private Sub GnC_ActiveTables()
+    Private Sub Create_ActiveTables()
         Dim MatchTypeName As String = ""
         Dim KOLinks As String = ""
-        Dim StyledPrintName As String = ""
+        Dim RefreshMeta As String = ""
         Try
             ' num is the part of Tabl_Name after the last '-', converted to a number, so tables
             ' sort numerically: "T-10" comes after "T-9", not after "T-1".
@@ -60,13 +60,13 @@ Partial Public Class Main
             Next
             HTML_ACTIVE_TABLES += "</TABLE>" & vbCrLf
 
-            HTML_ACTIVE_TABLES += GnC_LastGames()
+            HTML_ACTIVE_TABLES += Create_LastGames()
 
             ' The page reloads itself every 30 seconds.
-            StyledPrintName = "<meta http-equiv='refresh' content='30'>"
+            RefreshMeta = "<meta http-equiv='refresh' content='30'>"
             ' The output name is the database name without "alderix_", e.g. "alderix_cup" gives
             ' "cup". The result of SaveHTML is ignored.
-            If SaveHTML(My.Settings.Datenbankname.Replace("alderix_", ""), "active_tables", HTMLConvert(ReplaceCommonHTMLs(BaseHTML, StyledPrintName).Replace("%HTML_CONTENT%", HTML_ACTIVE_TABLES)), ".html") Then
+            If SaveHTML(My.Settings.Datenbankname.Replace("alderix_", ""), "active_tables", HTMLConvert(ReplaceCommonHTMLs(BaseHTML, RefreshMeta).Replace("%HTML_CONTENT%", HTML_ACTIVE_TABLES)), ".html") Then
             End If
         Catch ex As Exception
             TB_Log.Text += Date.Now & " - ABBRUCH bei Create Active Tables: " & ex.Message & vbCrLf
@@ -78,7 +78,7 @@ Partial Public Class Main
     ''' Builds the overview page for one class: links to groups and brackets, then a standings table
     ''' per group. It also triggers each group's detail output.
     ''' </summary>
-    Private Sub GnC_Groups(ByVal TypeID As Int16)
+    Private Sub Create_Groups(ByVal TypeID As Int16)
         Dim AllGroups As New Dictionary(Of Int16, Gruppe)
         Dim AktGruppe As New Gruppe
         Dim CurrentGroupType As Integer = -1
@@ -310,12 +310,12 @@ Partial Public Class Main
                 GrouTypeHTML += "</TABLE><BR />" & vbCrLf
                 AllGroupsHTML.Add(akt_gruppe, GrouTypeHTML)
                 CompleteHTML += GrouTypeHTML
-                ' Team classes (Kind 4) go to GnC_TeamMatches, and all others to GnC_SingleGroup.
+                ' Team classes (Kind 4) go to Create_TeamMatches, and all others to Create_SingleGroup.
                 If AllTypes(TypeID).Kind <> 4 Then
-                    GnC_SingleGroup(akt_gruppe, TypeID)
+                    Create_SingleGroup(akt_gruppe, TypeID)
                 Else
                     If AllTypes(TypeID).Kind = 4 Then
-                        GnC_TeamMatches(akt_gruppe, TypeID)
+                        Create_TeamMatches(akt_gruppe, TypeID)
                     End If
                 End If
             Next

@@ -18,7 +18,7 @@ Partial Public Class Main
     ''' renders one 32-player part of a 64 or 128 field. For Kind 4 it also saves a detail page for
     ''' each match.
     ''' </summary>
-    Private Sub GnC_KO(TypeID As Short, Optional Trostrunde As Short = 0, Optional DritterPlatz As Short = 0, Optional KomplettKO As Short = 0, Optional TeilKO As Short = 0)
+    Private Sub Create_KO(TypeID As Short, Optional Trostrunde As Short = 0, Optional DritterPlatz As Short = 0, Optional KomplettKO As Short = 0, Optional TeilKO As Short = 0)
         Dim CompleteHTML As String
         Dim sTitle As String = ""
         Dim i As Integer
@@ -33,7 +33,7 @@ Partial Public Class Main
         ' Any exception ends the whole stage, and a bracket page not yet saved at that point is
         ' not saved. Detail pages saved before the exception stay in place.
         Try
-            'Feststellung welche KO-Phase wir GnCen
+            'Feststellung welche KO-Phase wir erstellen
             If Trostrunde = 1 Then
                 ' Group 1000 holds the consolation round and group 999 the main round. Only
                 ' matches with Matc_Parent_ID 0 are read.
@@ -217,7 +217,7 @@ Partial Public Class Main
                         'Prüfen ob bei Kind 4 + != 0 und Zeitplanung
                         If AllTypes(TypeID).Kind = 4 Then
                             CompleteHTML = ReplaceCommonHTMLs(BaseHTML, "")
-                            CompleteHTML = CompleteHTML.Replace("%HTML_CONTENT%", "<span class='alderix_gruppen_ueberschrift'>" & sTitle & " - Einzelergebnis</span><br /><br >" & AllLinksHTML(TypeID) & "<br />" & GnC_TeamMatch(MatchLine("Matc_ID"), MatchLine("Matc_Play1_ID"), MatchLine("Matc_Play2_ID"), MatchLine("Matc_Winner_ID")))
+                            CompleteHTML = CompleteHTML.Replace("%HTML_CONTENT%", "<span class='alderix_gruppen_ueberschrift'>" & sTitle & " - Einzelergebnis</span><br /><br >" & AllLinksHTML(TypeID) & "<br />" & Create_TeamMatch(MatchLine("Matc_ID"), MatchLine("Matc_Play1_ID"), MatchLine("Matc_Play2_ID"), MatchLine("Matc_Winner_ID")))
                             ' This is written to the same target as the bracket page below, so the
                             ' relative link "./match_ID.html" resolves.
                             SaveHTML(My.Settings.Datenbankname.Replace("alderix_", ""), "match_" & MatchLine("Matc_ID"), HTMLConvert(CompleteHTML), ".html")
@@ -227,10 +227,10 @@ Partial Public Class Main
                         ' a linked result and its own detail page.
                         KOHTML = KOHTML.Replace("%" & MatchLine("Matc_Nr") & "%", "<A HREF='./match_" & MatchLine("Matc_ID") & ".html' class='alderix_ko_ergebnisse'>" & MatchLine("matc_resultteam1") & " : " & MatchLine("matc_resultteam2") & "</A>")
                         CompleteHTML = ReplaceCommonHTMLs(BaseHTML, "")
-                        CompleteHTML = CompleteHTML.Replace("%HTML_CONTENT%", "<span class='alderix_gruppen_ueberschrift'>" & sTitle & " - Einzelergebnis</span><br /><br >" & AllLinksHTML(TypeID) & "<br />" & GnC_TeamMatch(MatchLine("Matc_ID"), MatchLine("Matc_Play1_ID"), MatchLine("Matc_Play2_ID"), MatchLine("Matc_Winner_ID")))
+                        CompleteHTML = CompleteHTML.Replace("%HTML_CONTENT%", "<span class='alderix_gruppen_ueberschrift'>" & sTitle & " - Einzelergebnis</span><br /><br >" & AllLinksHTML(TypeID) & "<br />" & Create_TeamMatch(MatchLine("Matc_ID"), MatchLine("Matc_Play1_ID"), MatchLine("Matc_Play2_ID"), MatchLine("Matc_Winner_ID")))
                         SaveHTML(My.Settings.Datenbankname.Replace("alderix_", ""), "match_" & MatchLine("Matc_ID"), HTMLConvert(CompleteHTML), ".html")
                     Else
-                        If CB_Zeitplan.Checked = True Then KOHTML = KOHTML.Replace("%" & MatchLine("Matc_Nr") & "%", GnC_KOZeitplan(MatchLine("Matc_ID"))) Else KOHTML = KOHTML.Replace("%" & MatchLine("Matc_Nr") & "%", "&nbsp;")
+                        If CB_Zeitplan.Checked = True Then KOHTML = KOHTML.Replace("%" & MatchLine("Matc_Nr") & "%", Create_KOZeitplan(MatchLine("Matc_ID"))) Else KOHTML = KOHTML.Replace("%" & MatchLine("Matc_Nr") & "%", "&nbsp;")
                         KOHTML = KOHTML.Replace("%" & MatchLine("Matc_Nr") & "%", "&nbsp;")
                     End If
                 Else

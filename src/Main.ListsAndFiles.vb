@@ -11,11 +11,11 @@ Imports HtmlAgilityPack
 Partial Public Class Main
     Inherits System.Windows.Forms.Form
 
-    Private Sub GnC_Teilnehmer()
+    Private Sub Create_Teilnehmer()
         Dim HTML2 As String = "<A name='anfang' class='alderix_gruppen_ueberschrift'>Turnierteilnehmer</A><BR /><BR />"
         Dim Spielerliste As String
         Dim Spieleranzahl As Int16 = 0
-        Dim Dummy As Object
+        Dim PageHTML As String
         Dim Ok As Boolean
 
         For Each Typ In AllTypes.Values
@@ -90,28 +90,28 @@ Partial Public Class Main
             End If
         Next
         'Common HTML Ersetzungen vornehmen
-        Dummy = ReplaceCommonHTMLs(BaseHTML, "")
+        PageHTML = ReplaceCommonHTMLs(BaseHTML, "")
         'Klasse generische Ersetzungen durchführen
-        Dummy = Dummy.Replace("%HTML_CONTENT%", HTML2)
+        PageHTML = PageHTML.Replace("%HTML_CONTENT%", HTML2)
         ' The folder is the database name without "alderix_", so "alderix_open" writes
         ' upload\open\starters.html.
-        Ok = SaveHTML(My.Settings.Datenbankname.Replace("alderix_", ""), "starters", HTMLConvert(Dummy))
+        Ok = SaveHTML(My.Settings.Datenbankname.Replace("alderix_", ""), "starters", HTMLConvert(PageHTML))
     End Sub
 
-    Private Sub GnC_Winners()
+    Private Sub Create_Winners()
         Dim HTML2 As String = "<A name='anfang' class='alderix_gruppen_ueberschrift'>Siegerliste</A><BR /><BR />"
         Dim SQL As String
         Dim DT As DataTable
         Dim max_Platz As String = "999"
         Dim erster As Boolean = False
         Dim Urkunden As String = ""
-        Dim Urkunden1 As String = ""
+        Dim UrkundenListe As String = ""
         Dim Urkunden2 As String = ""
         Dim Urkunden3 As String = ""
-        Dim Urkunden4 As String = ""
+        Dim UrkundenZelle As String = ""
         Dim Urkunden_Crypted As String = ""
         Dim Titel As String = ""
-        Dim Dummy As Object
+        Dim PageHTML As String
         Dim Ok As Boolean
 
         For Each Typ In AllTypes.Values
@@ -131,14 +131,14 @@ Partial Public Class Main
                 End If
                 HTML2 &= "<SPAN class='alderix_grouptype'>" & Typ.PrintName & Titel & "</SPAN><BR />"
                 HTML2 &= "<TABLE class='alderix_active_tables'>" & vbNewLine
-                ' The header cell is put in Urkunden4 here and overwritten per row. When
+                ' The header cell is put in UrkundenZelle here and overwritten per row. When
                 ' IsUrkundenPHP is False it stays empty, so no certificate column appears.
-                If IsUrkundenPHP Then Urkunden4 = "<TH class='alderix_at_tisch'>Urkunde</TH>"
+                If IsUrkundenPHP Then UrkundenZelle = "<TH class='alderix_at_tisch'>Urkunde</TH>"
 
                 If Typ.Kind = 1 Or Typ.Kind = 2 Or Typ.Kind = 3 Then
-                    HTML2 &= "<TR><TH class='alderix_at_tisch'>#</TH><TH class='alderix_at_spieler'>Name, Vorname</TH><TH class='alderix_at_verein'>Verein</TH>" & Urkunden4 & "</TR>" & vbNewLine
+                    HTML2 &= "<TR><TH class='alderix_at_tisch'>#</TH><TH class='alderix_at_spieler'>Name, Vorname</TH><TH class='alderix_at_verein'>Verein</TH>" & UrkundenZelle & "</TR>" & vbNewLine
                 ElseIf Typ.Kind = 4 Then
-                    HTML2 &= "<TR><TH class='alderix_at_tisch'>#</TH><TH class='alderix_at_spieler'>Team</TH><TH class='alderix_at_verein'>Verein</TH>" & Urkunden4 & "</TR>" & vbNewLine
+                    HTML2 &= "<TR><TH class='alderix_at_tisch'>#</TH><TH class='alderix_at_spieler'>Team</TH><TH class='alderix_at_verein'>Verein</TH>" & UrkundenZelle & "</TR>" & vbNewLine
                 End If
                 Try
                     If My.Settings.max_Winners > 0 Then
@@ -162,28 +162,28 @@ Partial Public Class Main
                     For Each DR As DataRow In DT.Rows
                         If IsUrkundenPHP Then
                             If Typ.Kind = 1 Then
-                                Urkunden4 = "<TD><A href='urkunde.php?ID=" & DR("plat_play1_id").ToString & "'>Urkunde</A></TD>"
+                                UrkundenZelle = "<TD><A href='urkunde.php?ID=" & DR("plat_play1_id").ToString & "'>Urkunde</A></TD>"
 
                             ElseIf Typ.Kind = 2 Then
-                                Urkunden4 = "<TD><A href='urkunde.php?ID=" & DR("plat_play1_id").ToString & "&Part=1'>Urkunde 1</A><BR />"
-                                Urkunden4 &= "<A href='urkunde.php?ID=" & DR("plat_play1_id").ToString & "&Part=2'>Urkunde 2</A></TD>"
+                                UrkundenZelle = "<TD><A href='urkunde.php?ID=" & DR("plat_play1_id").ToString & "&Part=1'>Urkunde 1</A><BR />"
+                                UrkundenZelle &= "<A href='urkunde.php?ID=" & DR("plat_play1_id").ToString & "&Part=2'>Urkunde 2</A></TD>"
 
                             ElseIf Typ.Kind = 3 Then
-                                Urkunden4 = "<TD><A href='urkunde.php?ID=" & DR("plat_play1_id").ToString & "&Part=1'>Urkunde</A><BR />"
-                                Urkunden4 &= "<A href='urkunde.php?ID=" & DR("plat_play1_id").ToString & "&Part=2'>Urkunde</A></TD>"
+                                UrkundenZelle = "<TD><A href='urkunde.php?ID=" & DR("plat_play1_id").ToString & "&Part=1'>Urkunde</A><BR />"
+                                UrkundenZelle &= "<A href='urkunde.php?ID=" & DR("plat_play1_id").ToString & "&Part=2'>Urkunde</A></TD>"
 
                             ElseIf Typ.Kind = 4 Then
-                                Urkunden4 = "<TD><A href='urkunde.php?ID=" & DR("plat_play1_id").ToString & "'>Urkunde</A></TD>"
+                                UrkundenZelle = "<TD><A href='urkunde.php?ID=" & DR("plat_play1_id").ToString & "'>Urkunde</A></TD>"
                             End If
                         End If
 
-                        HTML2 &= "<TR><TD>" & DR("plat_position") & "</TD><TD>" & GetPlayerName(DR("plat_play1_id"), Typ.Kind, False) & "</TD><TD>" & GetPlayerClub(DR("plat_play1_id"), Typ.Kind, False) & "</TD>" & Urkunden4 & "</TR>" & vbNewLine
+                        HTML2 &= "<TR><TD>" & DR("plat_position") & "</TD><TD>" & GetPlayerName(DR("plat_play1_id"), Typ.Kind, False) & "</TD><TD>" & GetPlayerClub(DR("plat_play1_id"), Typ.Kind, False) & "</TD>" & UrkundenZelle & "</TR>" & vbNewLine
                         ' Only a row at position 1 counts as finished. Without one, the Finally
                         ' block adds the "not finished" row.
                         If DR("plat_position") = "1" Then erster = True
                         ' One line per placement is collected across all types:
                         ' id;kind;position;print name;name;club.
-                        Urkunden1 &= DR("plat_play1_id").ToString & ";" & Typ.Kind & ";" & DR("plat_position") & ";" & Typ.PrintName & ";" & GetPlayerName(DR("plat_play1_id"), Typ.Kind, True) & ";" & GetPlayerClub(DR("plat_play1_id"), Typ.Kind, True) & vbNewLine
+                        UrkundenListe &= DR("plat_play1_id").ToString & ";" & Typ.Kind & ";" & DR("plat_position") & ";" & Typ.PrintName & ";" & GetPlayerName(DR("plat_play1_id"), Typ.Kind, True) & ";" & GetPlayerClub(DR("plat_play1_id"), Typ.Kind, True) & vbNewLine
                     Next
 
                 Catch ex As Exception
@@ -199,18 +199,18 @@ Partial Public Class Main
             Next
         Next
         'Common HTML Ersetzungen vornehmen
-        Dummy = ReplaceCommonHTMLs(BaseHTML, "")
+        PageHTML = ReplaceCommonHTMLs(BaseHTML, "")
         'Klasse generische Ersetzungen durchführen
-        Dummy = Dummy.Replace("%HTML_CONTENT%", HTML2)
-        Ok = SaveHTML(My.Settings.Datenbankname.Replace("alderix_", ""), "winners", HTMLConvert(Dummy))
+        PageHTML = PageHTML.Replace("%HTML_CONTENT%", HTML2)
+        Ok = SaveHTML(My.Settings.Datenbankname.Replace("alderix_", ""), "winners", HTMLConvert(PageHTML))
 
         ' SaveUrkunden is only called when at least one placement was found.
-        If Not Urkunden1 = "" Then
-            SaveUrkunden(Urkunden1, "")
+        If Not UrkundenListe = "" Then
+            SaveUrkunden(UrkundenListe, "")
         End If
     End Sub
 
-    Private Function GnC_LastGames() As String
+    Private Function Create_LastGames() As String
         Dim HTML As String = "<BR /><BR /><BR /><A name='anfang' class='alderix_gruppen_ueberschrift'>Beendete Spiele der letzten 30 min</A><BR /><BR />" & vbNewLine
         Try
             ' A schedule row is matched by group, match number and round while it has no match id
@@ -262,7 +262,7 @@ Partial Public Class Main
         End Try
     End Function
 
-    Private Function GnC_Turnierinfo() As String
+    Private Function Create_Turnierinfo() As String
         Dim tmp As String = ""
         Dim titel As String = GetTourname()
         Dim datum As String = GetTourdate()
@@ -399,7 +399,7 @@ Partial Public Class Main
     Private Sub Timer1_Tick(sender As System.Object, e As System.EventArgs) Handles Timer1.Tick
         TS_ProgressBar.Value = 0
         If GenerateOK = True Then
-            BT_Start_Click(Nothing, Nothing)
+            BT_Generate_Click(Nothing, Nothing)
         End If
         If RB_GnUpload.Checked And UploadOK = True Then
             BT_MUpload_Click(Nothing, Nothing)

@@ -4,7 +4,7 @@ Imports WinSCP
 Partial Public Class Main
     Inherits System.Windows.Forms.Form
 
-    Private Sub GnC_SingleGroup(ByVal GruppenID As Short, ByVal TypeID As Short)
+    Private Sub Create_SingleGroup(ByVal GruppenID As Short, ByVal TypeID As Short)
         Dim ZeitCheck As DateTime
         Dim tmpHTML As String = "<A name='anfang' class='alderix_gruppen_ueberschrift'>" & AllTypes(TypeID).PrintName & " - Gruppen Detailansicht</A><BR /><BR />" & vbCrLf
         Try
@@ -50,12 +50,12 @@ Partial Public Class Main
 
             ' The group schedule goes after the results table. On error it returns "", so the page
             ' is still saved without it.
-            If CB_Zeitplan.Checked = True Then tmpHTML += GnC_GruppenZeitplan(GruppenID)
+            If CB_Zeitplan.Checked = True Then tmpHTML += Create_GruppenZeitplan(GruppenID)
 
             Dim onlineHTML = ReplaceCommonHTMLs(BaseHTML, "")
             onlineHTML = onlineHTML.Replace("%HTML_CONTENT%", tmpHTML)
 
-            ' GnC_TeamMatches uses the same page name, "group_" plus the id.
+            ' Create_TeamMatches uses the same page name, "group_" plus the id.
             Dim ret As Boolean = SaveHTML(My.Settings.Datenbankname.Replace("alderix_", ""), "group_" & CType(GruppenID, String), HTMLConvert(onlineHTML), ".html")
         Catch ex As Exception
             ' The error is logged and not rethrown, so the caller goes on with the next page while
@@ -65,7 +65,7 @@ Partial Public Class Main
         End Try
     End Sub
 
-    Private Sub GnC_Zeitplan()
+    Private Sub Create_Zeitplan()
         Dim CheckRunde As DateTime
         Dim CheckTag As DateTime
         Dim tmpHTML As String = "<A name='anfang' class='alderix_gruppen_ueberschrift'>Zeitplan</A><BR /><BR />" & vbCrLf
@@ -127,12 +127,12 @@ Partial Public Class Main
         End Try
     End Sub
 
-    Private Function GnC_GruppenZeitplan(ByVal GroupId As Integer)
+    Private Function Create_GruppenZeitplan(ByVal GroupId As Integer)
         Dim CheckRunde As DateTime
         Dim CheckTag As DateTime
         Dim tmpHTML As String = "<BR /><BR /><A name='anfang' class='alderix_gruppen_ueberschrift'>Zeitplan</A><BR /><BR />" & vbCrLf
         Try
-            ' Same layout as GnC_Zeitplan, limited to one group and returned as a fragment instead
+            ' Same layout as Create_Zeitplan, limited to one group and returned as a fragment instead
             ' of saved. Filtering on Grou_Id drops rows without a joined group.
             Dim dt As DataTable = DBAbfrage("SELECT * FROM matches inner join type on Type_ID = Matc_Type_ID left join groups on (Matc_Grou_id = Grou_id) left join schedule on (Matc_Grou_id = Sche_Grou_id and Sche_MatchNr = Matc_nr and matc_roundnumber = Sche_RoundNumber and sche_matc_id = 0) OR (matc_id = Sche_matc_id) WHERE Grou_Id=" & GroupId & " AND Sche_Date IS NOT NULL ORDER BY Sche_Date ASC")
 
@@ -178,7 +178,7 @@ Partial Public Class Main
         End Try
     End Function
 
-    Private Function GnC_KOZeitplan(ByVal MatcId As Integer)
+    Private Function Create_KOZeitplan(ByVal MatcId As Integer)
         Dim tmpMatch As String = "&nbsp;"
         Dim CheckRunde As DateTime
         Try
@@ -204,7 +204,7 @@ Partial Public Class Main
         End Try
     End Function
 
-    Private Sub GnC_TeamMatches(ByVal GruppenID As Integer, ByVal TypeID As Short)
+    Private Sub Create_TeamMatches(ByVal GruppenID As Integer, ByVal TypeID As Short)
         ' These dictionary lookups run outside the Try, so a missing key reaches the caller
         ' instead of the log.
         Dim tmpHTML As String = "<A name='anfang' class='alderix_gruppen_ueberschrift'>" & AllTypes(TypeID).PrintName & " - Gruppen Detailansicht</A><BR /><BR />" & vbCrLf
@@ -213,11 +213,11 @@ Partial Public Class Main
         tmpHTML = tmpHTML & AllGroupsHTML(CType(GruppenID, Short)) & vbCrLf
         Try
             ' Only top-level team matches are selected. Their sub-matches are read by
-            ' GnC_TeamMatch through Matc_Parent_ID.
+            ' Create_TeamMatch through Matc_Parent_ID.
             Dim dt As DataTable = DBAbfrage("SELECT * FROM matches AS m WHERE m.Matc_Parent_ID=0 AND m.Matc_Grou_Id=" & GruppenID)
             For Each row As DataRow In dt.Rows
                 ' Null team or winner ids are passed on as 0.
-                tmpHTML += GnC_TeamMatch(row.Item("Matc_ID"), CheckNull(Of Integer)(row, "Matc_Play1_ID", 0), CheckNull(Of Integer)(row, "Matc_Play2_ID", 0), CheckNull(Of Integer)(row, "Matc_Winner_ID", 0))
+                tmpHTML += Create_TeamMatch(row.Item("Matc_ID"), CheckNull(Of Integer)(row, "Matc_Play1_ID", 0), CheckNull(Of Integer)(row, "Matc_Play2_ID", 0), CheckNull(Of Integer)(row, "Matc_Winner_ID", 0))
             Next
             Dim onlineHTML = ReplaceCommonHTMLs(BaseHTML, "")
             onlineHTML = onlineHTML.Replace("%HTML_CONTENT%", tmpHTML)
@@ -229,7 +229,7 @@ Partial Public Class Main
         End Try
     End Sub
 
-    Private Function GnC_TeamMatch(ByVal MatchId As Integer, ByVal Team1 As Integer, ByVal Team2 As Integer, ByVal Winner As Integer) As String
+    Private Function Create_TeamMatch(ByVal MatchId As Integer, ByVal Team1 As Integer, ByVal Team2 As Integer, ByVal Winner As Integer) As String
         Dim tmpHTML As String = ""
         Dim tmpSetResult As String
         Dim TeamSetsW1 As Short = 0, TeamSetsW2 As Short = 0

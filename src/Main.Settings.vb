@@ -170,7 +170,7 @@ Partial Public Class Main
         My.Settings.Save()
     End Sub
 
-    Private Sub TB_max_Winners_Check(sender As Object, e As EventArgs) Handles TB_max_Winners.Leave
+    Private Sub TB_max_Winners_Leave(sender As Object, e As EventArgs) Handles TB_max_Winners.Leave
         ' Val reads the leading number, so "12abc" gives 12 and "abc" gives 0. CInt rounds halves
         ' to even, so "2.5" gives 2.
         Dim anz As Integer = CInt(Val(TB_max_Winners.Text))
@@ -198,11 +198,11 @@ Partial Public Class Main
         ToolTip1.SetToolTip(L_FTP_Gesamtpfad, FTP_PATH)
     End Sub
 
-    Private Sub TB_FTP_Host_TextChanged(sender As System.Object, e As System.EventArgs) Handles TB_FTP_Host.Leave
+    Private Sub TB_FTP_Host_Leave(sender As System.Object, e As System.EventArgs) Handles TB_FTP_Host.Leave
         TB_FTP_Host.Text = TB_FTP_Host.Text.ToLower().Replace("ftp://", "").Replace("http://", "")
     End Sub
 
-    Private Sub TB_FTP_Remote_TextChanged(sender As System.Object, e As System.EventArgs) Handles TB_FTP_Remote.Leave
+    Private Sub TB_FTP_Remote_Leave(sender As System.Object, e As System.EventArgs) Handles TB_FTP_Remote.Leave
         ' Only one leading and one trailing slash are removed, e.g. "//a/" becomes "/a".
         TB_FTP_Remote.Text = TB_FTP_Remote.Text.Trim()
         If TB_FTP_Remote.Text.Trim().StartsWith("/") Then TB_FTP_Remote.Text = TB_FTP_Remote.Text.Remove(0, 1)
@@ -226,7 +226,7 @@ Partial Public Class Main
         My.Settings.Save()
     End Sub
 
-    Private Sub TB_FTP_Host_TextChanged_1(sender As System.Object, e As System.EventArgs) Handles TB_FTP_Remote.TextChanged, TB_FTP_Host.TextChanged
+    Private Sub TB_FTP_TextChanged(sender As System.Object, e As System.EventArgs) Handles TB_FTP_Remote.TextChanged, TB_FTP_Host.TextChanged
         FTP_PATH = FTPRegex(TB_FTP_Remote.Text)
         L_FTP_Gesamtpfad.Text = "FTP-Pfad: " & vbNewLine & FTP_PATH
         ToolTip1.SetToolTip(L_FTP_Gesamtpfad, FTP_PATH)
@@ -252,7 +252,7 @@ Partial Public Class Main
         My.Settings.Save()
     End Sub
 
-    Private Sub CB_Zeitplan_SelectedIndexChanged(sender As System.Object, e As System.EventArgs) Handles CB_Zeitplan.CheckedChanged
+    Private Sub CB_Zeitplan_CheckedChanged(sender As System.Object, e As System.EventArgs) Handles CB_Zeitplan.CheckedChanged
         My.Settings.Zeitplan = CB_Zeitplan.Checked
         My.Settings.Save()
     End Sub
@@ -262,7 +262,7 @@ Partial Public Class Main
         My.Settings.Save()
     End Sub
 
-    Private Sub CB_StarterNoDoubles_SelectedIndexChanged(sender As System.Object, e As System.EventArgs) Handles CB_StarterNoDoubles.CheckedChanged
+    Private Sub CB_StarterNoDoubles_CheckedChanged(sender As System.Object, e As System.EventArgs) Handles CB_StarterNoDoubles.CheckedChanged
         My.Settings.StartersNoDoubles = CB_StarterNoDoubles.Checked
         My.Settings.Save()
     End Sub
@@ -402,7 +402,7 @@ Partial Public Class Main
         End If
     End Sub
 
-    Private Sub TP_Settings_Click(sender As System.Object, e As System.EventArgs) Handles TP_Settings.Enter
+    Private Sub TP_Settings_Enter(sender As System.Object, e As System.EventArgs) Handles TP_Settings.Enter
         Dim ordner As String = Application.StartupPath & System.IO.Path.DirectorySeparatorChar & "upload" & System.IO.Path.DirectorySeparatorChar & My.Settings.Datenbankname.Replace("alderix_", "") & System.IO.Path.DirectorySeparatorChar
         ' The HTML button needs both index.html and index.content in the upload folder.
         If System.IO.File.Exists(ordner & "index.html") And System.IO.File.Exists(ordner & "index.content") Then BT_HTML.Enabled = True Else BT_HTML.Enabled = False

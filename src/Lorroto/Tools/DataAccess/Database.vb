@@ -40,11 +40,11 @@ Public Class Database
 
         End Using
     End Sub
-    Public Shared Function Query(ByVal factory As DbProviderFactory, ByVal connectionString As String, ByVal query__1 As String, ByVal parameters As IList(Of DbParameter)) As DataTable
+    Public Shared Function Query(ByVal factory As DbProviderFactory, ByVal connectionString As String, ByVal queryText As String, ByVal parameters As IList(Of DbParameter)) As DataTable
 
         ' The result table is named after the first table after FROM, or "Table" when none is
         ' found.
-        Dim table_name = GetTableNameFromQuery(query__1)
+        Dim table_name = GetTableNameFromQuery(queryText)
         Dim result = New DataTable(table_name)
 
         Using connection = factory.CreateConnection()
@@ -54,7 +54,7 @@ Public Class Database
 
             command.Connection = connection
             command.CommandType = CommandType.Text
-            command.CommandText = query__1
+            command.CommandText = queryText
 
             If parameters IsNot Nothing Then
                 For Each parameter As DbParameter In parameters
