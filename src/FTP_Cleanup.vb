@@ -70,8 +70,7 @@ Public Class FTP_Cleanup
             Cursor.Current = Cursors.WaitCursor
             'Löschen
             Try
-                Dim sessionOptions As New SessionOptions
-                sessionOptions = Main.FTP_Daten()
+                Dim sessionOptions As SessionOptions = Main.FTP_Daten()
 
                 Using session As New Session
                     session.Open(sessionOptions)
@@ -163,8 +162,7 @@ Public Class FTP_Cleanup
 
         Try
 
-            Dim sessionOptions As New SessionOptions
-            sessionOptions = Main.FTP_Daten()
+            Dim sessionOptions As SessionOptions = Main.FTP_Daten()
 
             Using session As New Session
 

@@ -38,7 +38,6 @@ Partial Public Class Main
         If HTML_Layout = "Fehler" Then Exit Sub
         BaseHTML = HTML_Layout
         '##### Grab Data for Layout and Content
-        Dim FT1, FT2, FT3, FT4, FT5, FT6, FT7, FT8, FT9, FT10, FT11, FT12, FT13, FT14 As Boolean
         ' The data loads run in a fixed chain. The first one that fails is logged and stops the
         ' chain, and then no page is generated or saved in this run.
         If Not Grab_CommonData() Then
@@ -66,7 +65,7 @@ Partial Public Class Main
             Create_Teilnehmer()
             Create_Winners()
             Create_Zeitplan()
-            FT1 = SaveHTML(My.Settings.Datenbankname.Replace("alderix_", ""), "turnierinfo", Create_Turnierinfo(), ".xml")
+            SaveHTML(My.Settings.Datenbankname.Replace("alderix_", ""), "turnierinfo", Create_Turnierinfo(), ".xml")
             '##### PER kategorie Generierungen
             For Each Schluessel As Short In AllTypes.Keys
                 Create_Groups(Schluessel)
@@ -105,7 +104,7 @@ Partial Public Class Main
             Dim ContentHTML As String = ReplaceCommonHTMLs(BaseHTML, "")
             ContentHTML = ContentHTML.Replace("%HTML_CONTENT%", LoadHTML(Application.StartupPath & System.IO.Path.DirectorySeparatorChar & "upload" & System.IO.Path.DirectorySeparatorChar & My.Settings.Datenbankname.Replace("alderix_", "") & System.IO.Path.DirectorySeparatorChar & "index.content"))
             '##### Generation der HTML index.html Seite und Abspeicherung
-            FT14 = SaveHTML(My.Settings.Datenbankname.Replace("alderix_", ""), "index", HTMLConvert(ContentHTML), ".html")
+            SaveHTML(My.Settings.Datenbankname.Replace("alderix_", ""), "index", HTMLConvert(ContentHTML), ".html")
             '##############################################################
             SetGenerateTime()
             TB_Log.Text &= DateTime.Now & " - Generierung abgeschlossen" & vbNewLine

@@ -82,13 +82,9 @@ Partial Public Class Main
         Dim FTPpath As String = FTPRegex(My.Settings.FTP_Remote)
         Try
             'FTP-Zugangsdaten in SessionOptions übertragen
-            Dim mySessionOptions As New SessionOptions
-            mySessionOptions = FTP_Daten()
+            Dim mySessionOptions As SessionOptions = FTP_Daten()
             Using session As New WinSCP.Session
                 session.Open(mySessionOptions)
-                'Übertragungsoptionen sind hier nicht nötlg. Es wird nur gelöscht.
-                Dim transferOptions As New TransferOptions
-                transferOptions.TransferMode = TransferMode.Binary
                 'Alle Kinder mit Wildcards löschen
                 session.RemoveFiles(session.EscapeFileMask(FTPpath) + "*").Check()
                 TB_Log.Text &= DateTime.Now & " - Löschen erfolgreich." & vbNewLine
@@ -112,8 +108,7 @@ Partial Public Class Main
         End If
         Try
             'FTP-Zugangsdaten in SessionOptions übertragen
-            Dim mySessionOptions As New SessionOptions
-            mySessionOptions = FTP_Daten()
+            Dim mySessionOptions As SessionOptions = FTP_Daten()
             Using session As New WinSCP.Session
                 session.Open(mySessionOptions)
                 TB_Log.Text &= DateTime.Now & " - FTP-Server gefunden." & vbNewLine
@@ -134,8 +129,7 @@ Partial Public Class Main
         Try
             'FTP-Zugangsdaten in SessionOptions übertragen
             'Verbindungsoptionen
-            Dim mySessionOptions As New SessionOptions
-            mySessionOptions = FTP_Daten()
+            Dim mySessionOptions As SessionOptions = FTP_Daten()
             Using session As New WinSCP.Session
                 'Test, ob path existiert, dann neu anlegen,
                 session.Open(mySessionOptions)
@@ -194,8 +188,7 @@ Partial Public Class Main
 
         Try
             'FTP-Zugangsdaten in SessionOptions übertragen
-            Dim mySessionOptions As New SessionOptions
-            mySessionOptions = FTP_Daten()
+            Dim mySessionOptions As SessionOptions = FTP_Daten()
             Using session As New WinSCP.Session
                 session.Open(mySessionOptions)
                 ' Check() throws if the transfer failed, so a missing access.xml goes to the Catch

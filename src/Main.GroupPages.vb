@@ -19,7 +19,6 @@ Partial Public Class Main
     ''' </summary>
     Private Sub Create_ActiveTables()
         Dim MatchTypeName As String = ""
-        Dim KOLinks As String = ""
         Dim RefreshMeta As String = ""
         Try
             ' num is the part of Tabl_Name after the last '-', converted to a number, so tables
@@ -66,8 +65,7 @@ Partial Public Class Main
             RefreshMeta = "<meta http-equiv='refresh' content='30'>"
             ' The output name is the database name without "alderix_", e.g. "alderix_cup" gives
             ' "cup". The result of SaveHTML is ignored.
-            If SaveHTML(My.Settings.Datenbankname.Replace("alderix_", ""), "active_tables", HTMLConvert(ReplaceCommonHTMLs(BaseHTML, RefreshMeta).Replace("%HTML_CONTENT%", HTML_ACTIVE_TABLES)), ".html") Then
-            End If
+            SaveHTML(My.Settings.Datenbankname.Replace("alderix_", ""), "active_tables", HTMLConvert(ReplaceCommonHTMLs(BaseHTML, RefreshMeta).Replace("%HTML_CONTENT%", HTML_ACTIVE_TABLES)), ".html")
         Catch ex As Exception
             TB_Log.Text += Date.Now & " - ABBRUCH bei Create Active Tables: " & ex.Message & vbCrLf
         Finally
@@ -329,8 +327,7 @@ Partial Public Class Main
                 KOLinks = ""
             End If
 
-            If SaveHTML(My.Settings.Datenbankname.Replace("alderix_", ""), "type_" & TypeID, HTMLConvert(ReplaceCommonHTMLs(BaseHTML, KOLinks).Replace("%HTML_CONTENT%", CompleteHTML)), ".html") Then
-            End If
+            SaveHTML(My.Settings.Datenbankname.Replace("alderix_", ""), "type_" & TypeID, HTMLConvert(ReplaceCommonHTMLs(BaseHTML, KOLinks).Replace("%HTML_CONTENT%", CompleteHTML)), ".html")
         Catch ex As Exception
             TB_Log.Text += Date.Now & " - ABBRUCH bei Create Groups: " & ex.Message & vbCrLf
         Finally

@@ -28,7 +28,6 @@ Partial Public Class Main
         Dim KOQuery As String
         Dim KOTable As DataTable
         Dim KOHTML As String
-        Dim DoKOSave As Boolean
 
         ' Any exception ends the whole stage, and a bracket page not yet saved at that point is
         ' not saved. Detail pages saved before the exception stay in place.
@@ -328,7 +327,7 @@ Partial Public Class Main
 
             ' The file name includes TypeID, TeilKO and Trostrunde, so main round, consolation
             ' round and each part of a field get separate pages. Example: "ko_type_3_2_0".
-            DoKOSave = SaveHTML(My.Settings.Datenbankname.Replace("alderix_", ""), "ko_type_" & TypeID & "_" & TeilKO & "_" & Trostrunde, HTMLConvert(CopyHTML), ".html")
+            SaveHTML(My.Settings.Datenbankname.Replace("alderix_", ""), "ko_type_" & TypeID & "_" & TeilKO & "_" & Trostrunde, HTMLConvert(CopyHTML), ".html")
 
         Catch ex As Exception
             TB_Log.Text = TB_Log.Text & DateTime.Now & " - ABBRUCH bei Create KO Field: " & ex.Message & vbNewLine

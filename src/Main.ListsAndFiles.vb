@@ -16,7 +16,6 @@ Partial Public Class Main
         Dim Spielerliste As String
         Dim Spieleranzahl As Int16 = 0
         Dim PageHTML As String
-        Dim Ok As Boolean
 
         For Each Typ In AllTypes.Values
             ' Kinds 2 and 3 are pairs from AllDoubles and kind 4 teams from AllTeams. Pairs are
@@ -95,7 +94,7 @@ Partial Public Class Main
         PageHTML = PageHTML.Replace("%HTML_CONTENT%", HTML2)
         ' The folder is the database name without "alderix_", so "alderix_open" writes
         ' upload\open\starters.html.
-        Ok = SaveHTML(My.Settings.Datenbankname.Replace("alderix_", ""), "starters", HTMLConvert(PageHTML))
+        SaveHTML(My.Settings.Datenbankname.Replace("alderix_", ""), "starters", HTMLConvert(PageHTML))
     End Sub
 
     Private Sub Create_Winners()
@@ -104,15 +103,10 @@ Partial Public Class Main
         Dim DT As DataTable
         Dim max_Platz As String = "999"
         Dim erster As Boolean = False
-        Dim Urkunden As String = ""
         Dim UrkundenListe As String = ""
-        Dim Urkunden2 As String = ""
-        Dim Urkunden3 As String = ""
         Dim UrkundenZelle As String = ""
-        Dim Urkunden_Crypted As String = ""
         Dim Titel As String = ""
         Dim PageHTML As String
-        Dim Ok As Boolean
 
         For Each Typ In AllTypes.Values
             ' With Trostrunde 0 the type is listed once. With 1 it is listed twice, main round
@@ -202,7 +196,7 @@ Partial Public Class Main
         PageHTML = ReplaceCommonHTMLs(BaseHTML, "")
         'Klasse generische Ersetzungen durchführen
         PageHTML = PageHTML.Replace("%HTML_CONTENT%", HTML2)
-        Ok = SaveHTML(My.Settings.Datenbankname.Replace("alderix_", ""), "winners", HTMLConvert(PageHTML))
+        SaveHTML(My.Settings.Datenbankname.Replace("alderix_", ""), "winners", HTMLConvert(PageHTML))
 
         ' SaveUrkunden is only called when at least one placement was found.
         If Not UrkundenListe = "" Then

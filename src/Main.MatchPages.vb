@@ -11,7 +11,7 @@ Partial Public Class Main
             ' The left join keeps matches that have no schedule. A schedule row is linked either
             ' by group, match number and round when sche_matc_id is 0, or directly by match id. A
             ' match that fits several schedule rows appears once per row.
-            Dim dt As DataTable = DBAbfrage("SELECT * FROM matches inner join type on Type_ID = Matc_Type_ID left join schedule on (Matc_Grou_id = Sche_Grou_id and Sche_MatchNr = Matc_nr and matc_roundnumber = Sche_RoundNumber and sche_matc_id = 0) OR (matc_id = Sche_matc_id) where Matc_Grou_Id=" & CType(GruppenID, String) & " ORDER BY Matc_RoundNumber ASC")
+            Dim dt As DataTable = DBAbfrage("SELECT * FROM matches inner join type on Type_ID = Matc_Type_ID left join schedule on (Matc_Grou_id = Sche_Grou_id and Sche_MatchNr = Matc_nr and matc_roundnumber = Sche_RoundNumber and sche_matc_id = 0) OR (matc_id = Sche_matc_id) where Matc_Grou_Id=" & GruppenID & " ORDER BY Matc_RoundNumber ASC")
 
             tmpHTML = tmpHTML & AllLinksHTML(TypeID) & "<BR />" & vbCrLf
             tmpHTML = tmpHTML & AllGroupsHTML(GruppenID) & vbCrLf
@@ -44,7 +44,7 @@ Partial Public Class Main
                 ' Player IDs and Type_Kind must not be null, or the cast throws and the whole page
                 ' is skipped. The raw result "11=8,9=11" is shown as "11:8 | 9:11"; a null raw
                 ' result of a match not yet played is shown empty.
-                tmpHTML += "<TD>" & GetPlayerName(CType(row.Item("Matc_Play1_ID"), Integer), CType(row.Item("Type_Kind"), Integer), False) & "</TD><TD>" & GetPlayerName(CType(row.Item("Matc_Play2_ID"), Integer), CType(row.Item("Type_Kind"), Integer), False) & "</TD><TD>" & CheckNull(Of String)(row, "Matc_ResultRaw", "").Replace("=", ":").Replace(",", " | ") & "</TD><TD>" & row.Item("Matc_Result") & "</TD></TR>" & vbCrLf
+                tmpHTML += "<TD>" & GetPlayerName(row.Item("Matc_Play1_ID"), row.Item("Type_Kind"), False) & "</TD><TD>" & GetPlayerName(row.Item("Matc_Play2_ID"), row.Item("Type_Kind"), False) & "</TD><TD>" & CheckNull(Of String)(row, "Matc_ResultRaw", "").Replace("=", ":").Replace(",", " | ") & "</TD><TD>" & row.Item("Matc_Result") & "</TD></TR>" & vbCrLf
             Next
             tmpHTML = tmpHTML & "</TABLE>" & vbCrLf
 
@@ -56,7 +56,7 @@ Partial Public Class Main
             onlineHTML = onlineHTML.Replace("%HTML_CONTENT%", tmpHTML)
 
             ' Create_TeamMatches uses the same page name, "group_" plus the id.
-            Dim ret As Boolean = SaveHTML(My.Settings.Datenbankname.Replace("alderix_", ""), "group_" & CType(GruppenID, String), HTMLConvert(onlineHTML), ".html")
+            SaveHTML(My.Settings.Datenbankname.Replace("alderix_", ""), "group_" & GruppenID, HTMLConvert(onlineHTML), ".html")
         Catch ex As Exception
             ' The error is logged and not rethrown, so the caller goes on with the next page while
             ' this one is not saved.
@@ -105,13 +105,13 @@ Partial Public Class Main
                 ' the cell blank, and an id missing from AllMatchTypes throws and aborts the page.
                 If CheckNull(Of String)(row, "Grou_Name", "&nbsp;") = "&nbsp;" Then
                     Dim tmpMaTy As String
-                    If CheckNull(Of Integer)(row, "Matc_MaTy_ID", 0) <> 0 Then tmpMaTy = CType(AllMatchTypes(CheckNull(Of Integer)(row, "Matc_MaTy_ID", 0)), String) Else tmpMaTy = "&nbsp;"
+                    If CheckNull(Of Integer)(row, "Matc_MaTy_ID", 0) <> 0 Then tmpMaTy = AllMatchTypes(CheckNull(Of Integer)(row, "Matc_MaTy_ID", 0)) Else tmpMaTy = "&nbsp;"
                     tmpHTML = tmpHTML & "<TD colspan='2'>" & tmpMaTy & "</TD>"
                 Else
                     tmpHTML = tmpHTML & "<TD>" & CheckNull(Of String)(row, "Grou_Name", "&nbsp;") & "</TD>"
                     tmpHTML = tmpHTML & "<TD>" & CheckNull(Of String)(row, "Matc_RoundNumber", "&nbsp;") & "</TD>"
                 End If
-                tmpHTML = tmpHTML & "<TD>" & GetPlayerName(CType(row.Item("Matc_Play1_ID"), Integer), CType(row.Item("Type_Kind"), Integer), False) & "</TD><TD>" & GetPlayerName(CType(row.Item("Matc_Play2_ID"), Integer), CType(row.Item("Type_Kind"), Integer), False) & "</TD>"
+                tmpHTML = tmpHTML & "<TD>" & GetPlayerName(row.Item("Matc_Play1_ID"), row.Item("Type_Kind"), False) & "</TD><TD>" & GetPlayerName(row.Item("Matc_Play2_ID"), row.Item("Type_Kind"), False) & "</TD>"
                 tmpHTML = tmpHTML & "<TD>" & CheckNull(Of String)(row, "Sche_Tabl_Name", "&nbsp;") & "</TD>"
                 tmpHTML += "</TR>" + vbCrLf
             Next
@@ -120,7 +120,7 @@ Partial Public Class Main
             Dim onlineHTML = ReplaceCommonHTMLs(BaseHTML, "")
             onlineHTML = onlineHTML.Replace("%HTML_CONTENT%", tmpHTML)
 
-            Dim ret As Boolean = SaveHTML(My.Settings.Datenbankname.Replace("alderix_", ""), "zeitplan", HTMLConvert(onlineHTML), ".html")
+            SaveHTML(My.Settings.Datenbankname.Replace("alderix_", ""), "zeitplan", HTMLConvert(onlineHTML), ".html")
         Catch ex As Exception
             TB_Log.Text += DateTime.Now & " - ABBRUCH bei Zeitplanerstellung: " & ex.Message & vbCrLf
         Finally
@@ -159,13 +159,13 @@ Partial Public Class Main
                 tmpHTML = tmpHTML & "<TD nowrap>" & CheckNull(Of String)(row, "Type_PrintName", "&nbsp;") & "</TD>"
                 If CheckNull(Of String)(row, "Grou_Name", "&nbsp;") = "&nbsp;" Then
                     Dim tmpMaTy As String
-                    If CheckNull(Of Integer)(row, "Matc_MaTy_ID", 0) <> 0 Then tmpMaTy = CType(AllMatchTypes(CheckNull(Of Integer)(row, "Matc_MaTy_ID", 0)), String) Else tmpMaTy = "&nbsp;"
+                    If CheckNull(Of Integer)(row, "Matc_MaTy_ID", 0) <> 0 Then tmpMaTy = AllMatchTypes(CheckNull(Of Integer)(row, "Matc_MaTy_ID", 0)) Else tmpMaTy = "&nbsp;"
                     tmpHTML = tmpHTML & "<TD colspan='2'>" & tmpMaTy & "</TD>"
                 Else
                     tmpHTML = tmpHTML & "<TD>" & CheckNull(Of String)(row, "Grou_Name", "&nbsp;") & "</TD>"
                     tmpHTML = tmpHTML & "<TD>" & CheckNull(Of String)(row, "Matc_RoundNumber", "&nbsp;") & "</TD>"
                 End If
-                tmpHTML = tmpHTML & "<TD>" & GetPlayerName(CType(row.Item("Matc_Play1_ID"), Integer), CType(row.Item("Type_Kind"), Integer), False) & "</TD><TD>" & GetPlayerName(CType(row.Item("Matc_Play2_ID"), Integer), CType(row.Item("Type_Kind"), Integer), False) & "</TD>"
+                tmpHTML = tmpHTML & "<TD>" & GetPlayerName(row.Item("Matc_Play1_ID"), row.Item("Type_Kind"), False) & "</TD><TD>" & GetPlayerName(row.Item("Matc_Play2_ID"), row.Item("Type_Kind"), False) & "</TD>"
                 tmpHTML = tmpHTML & "<TD>" & CheckNull(Of String)(row, "Sche_Tabl_Name", "&nbsp;") & "</TD>"
                 tmpHTML += "</TR>" + vbCrLf
             Next
@@ -222,7 +222,7 @@ Partial Public Class Main
             Dim onlineHTML = ReplaceCommonHTMLs(BaseHTML, "")
             onlineHTML = onlineHTML.Replace("%HTML_CONTENT%", tmpHTML)
 
-            Dim ret As Boolean = SaveHTML(My.Settings.Datenbankname.Replace("alderix_", ""), "group_" & CType(GruppenID, String), HTMLConvert(onlineHTML), ".html")
+            SaveHTML(My.Settings.Datenbankname.Replace("alderix_", ""), "group_" & GruppenID, HTMLConvert(onlineHTML), ".html")
         Catch ex As Exception
             TB_Log.Text += DateTime.Now & " - ABBRUCH bei Create Team Matches: " & ex.Message & vbCrLf
         Finally
@@ -260,7 +260,7 @@ Partial Public Class Main
                 ' stopping row, so unequal sets there still count even though the row is not
                 ' printed.
                 If CheckNull(Of String)(row2, "Matc_ResultRaw", "") <> "" Then
-                    tmpHTML += "<TR><TD>" & row2.Item("TeSM_Round") & "</TD><TD>" & row2.Item("TeSM_Play1") & " - " & row2.Item("TeSM_Play2") & "</TD><TD>" & GetPlayerName(CType(row2.Item("Matc_Play1_ID"), Integer), CType(row2.Item("TeSM_Kind"), Integer), False) & "</TD><TD>" & GetPlayerName(CType(row2.Item("Matc_Play2_ID"), Integer), CType(row2.Item("TeSM_Kind"), Integer), False) & "</TD><TD>" & row2.Item("Matc_ResultRaw").Replace("=", ":").Replace(",", " | ") & "</TD><TD>" & CheckNull(Of String)(row2, "Matc_Result", "0 : 0") & "</TD><TD>" & tmpSetResult & "</TD></TR>" & vbCrLf
+                    tmpHTML += "<TR><TD>" & row2.Item("TeSM_Round") & "</TD><TD>" & row2.Item("TeSM_Play1") & " - " & row2.Item("TeSM_Play2") & "</TD><TD>" & GetPlayerName(row2.Item("Matc_Play1_ID"), row2.Item("TeSM_Kind"), False) & "</TD><TD>" & GetPlayerName(row2.Item("Matc_Play2_ID"), row2.Item("TeSM_Kind"), False) & "</TD><TD>" & row2.Item("Matc_ResultRaw").Replace("=", ":").Replace(",", " | ") & "</TD><TD>" & CheckNull(Of String)(row2, "Matc_Result", "0 : 0") & "</TD><TD>" & tmpSetResult & "</TD></TR>" & vbCrLf
                 Else
                     Exit For
                 End If

@@ -411,7 +411,8 @@ Partial Public Class Main
 #End Region
 
     Private Function DBAbfrage(ByVal Query As String) As DataTable
-        Dim pro As String : pro = "" : Dim cns As String : cns = ""
+        Dim pro As String = ""
+        Dim cns As String = ""
         ' An unknown Connector leaves the provider name empty, and DbProviderFactories.GetFactory
         ' then throws.
         Select Case Connector
@@ -495,8 +496,7 @@ Partial Public Class Main
         Dim f_pfad As String = Application.StartupPath & System.IO.Path.DirectorySeparatorChar & "upload" & System.IO.Path.DirectorySeparatorChar & TB_DB_Name.Text.Replace("alderix_", "").Trim & System.IO.Path.DirectorySeparatorChar
         Dim FTP_REMOTE As String = FTPRegex(My.Settings.FTP_Remote)
         Try
-            Dim sessionOptions As New WinSCP.SessionOptions
-            sessionOptions = FTP_Daten()
+            Dim sessionOptions As WinSCP.SessionOptions = FTP_Daten()
             Using session As New WinSCP.Session
 
                 session.Open(sessionOptions)
@@ -514,12 +514,12 @@ Partial Public Class Main
                     TS_ProgressBar.Value = TS_ProgressBar.Value + TS_ProgressBar.Step
                     Refresh()
                 Next
-                TB_Log.Text += CStr(DateTime.Now) & " - Hochladen erfolgreich." & vbNewLine
+                TB_Log.Text += DateTime.Now & " - Hochladen erfolgreich." & vbNewLine
             End Using
             FTP_False = 0
             Return True
         Catch ex As Exception
-            TB_Log.Text += CStr(DateTime.Now) & " - Hochladen nicht erfolgreich! Fehler: " & ex.ToString() & vbNewLine
+            TB_Log.Text += DateTime.Now & " - Hochladen nicht erfolgreich! Fehler: " & ex.ToString() & vbNewLine
             ' Any failure empties and saves the stored file hashes. FTP_False counts failures in a
             ' row and is reset to 0 after a successful upload.
             FileHashes.Clear()
