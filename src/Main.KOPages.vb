@@ -33,7 +33,7 @@ Partial Public Class Main
         ' not saved. Detail pages saved before the exception stay in place.
         Try
             'Feststellung welche KO-Phase wir erstellen
-            If Trostrunde = 1 Then
+            If Trostrunde = KOCreateMode.Trost Then
                 ' Group 1000 holds the consolation round and group 999 the main round. Only
                 ' matches with Matc_Parent_ID 0 are read.
                 KOQuery = "SELECT * FROM matches AS m WHERE m.Matc_Grou_ID=1000 AND m.Matc_Parent_ID=0 AND m.Matc_Type_ID = " & TypeID
@@ -101,9 +101,9 @@ Partial Public Class Main
                 Exit Sub
             End If
 
-            If AllTypes(TypeID).Syst_ID = 5 And Trostrunde = 0 Then
+            If AllTypes(TypeID).Syst_ID = 5 And Trostrunde = KOCreateMode.normal Then
                 sTitle = AllTypes(TypeID).PrintName & " - TOP48 / Platzierungsrunde 1-24"
-            ElseIf AllTypes(TypeID).Syst_ID = 5 And Trostrunde = 1 Then
+            ElseIf AllTypes(TypeID).Syst_ID = 5 And Trostrunde = KOCreateMode.Trost Then
                 sTitle = AllTypes(TypeID).PrintName & " - TOP48 / Platzierungsrunde 25-48"
             ElseIf AllTypes(TypeID).Syst_ID = 11 Then
                 sTitle = AllTypes(TypeID).PrintName & " - TOP48 / Platzierungsrunde (12 x 4er-KO)"
@@ -113,7 +113,7 @@ Partial Public Class Main
                 sTitle = AllTypes(TypeID).PrintName & " - TOP32 / Platzierungsrunde"
             Else
                 sTitle = AllTypes(TypeID).PrintName & " - " & KOSize & "er KO-System"
-                If Trostrunde = 1 Then
+                If Trostrunde = KOCreateMode.Trost Then
                     sTitle = sTitle & " / Trostrunde"
                 Else
                     sTitle = sTitle & " / Hauptrunde"
